@@ -130,8 +130,8 @@ Partial Public Class Form1
         ' 12 cells, so each lane line gets 24 characters. If no density option is checked, n stays
         ' 0 and every lane line is empty.
         t = Int(n * tty / tus)
-        ' scm is never reset per measure, so only the very first cell of the whole run takes the
-        ' first-note branch. Every later cell, including the first cell of each measure, avoids
+        ' scm is never reset per measure, so only the very first cell of the whole run, when it has
+        ' notes, takes the first-note branch. Every later cell, including the first cell of each measure, avoids
         ' the lanes of the cell before.
         scm = 1
 
@@ -199,7 +199,7 @@ Partial Public Class Form1
 
             For ct = 1 To t
 
-                If scm <> 1 Then  '最初の音ではない場合
+                If scm <> 1 OrElse N1 = 0 Then  '最初の音ではない場合
 
                     ri = 1
 

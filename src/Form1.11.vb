@@ -209,10 +209,10 @@ Partial Public Class Form1
             ' boundaries.
             For Total_Notes = 1 To Total_End                 '総音符数分ループ
                 '絶対値の選定
-                If (ScNote <> 1) Then   '１小節目は省く その先は１小節ずれる
+                If (ScNote <> 1) OrElse N1 = 0 Then   '１小節目は省く その先は１小節ずれる
                     ' Maps the running slot number onto a cycle step, for example with Opt = 3:
                     ' ScNote 2 gives 2, 3 gives 3 (Mod 0 becomes Opt), and 4 gives 1. Only the
-                    ' very first slot of the whole run gets 0.
+                    ' very first slot of the whole run gets 0, when it has notes.
                     If (ScNote Mod Opt) = 1 Then
                         Opinion_sw = 1
                     ElseIf (ScNote Mod Opt) = 2 Then

@@ -191,10 +191,11 @@ Partial Public Class Form1
                         Exit Sub
                     End If
                     For k As Integer = 0 To 6
-                        ' The first bound at or above the draw selects the lane, e.g. a draw
-                        ' between RangeArray(1) and RangeArray(2) gives lane 3.
-                        If RandomValue <= RangeArray(k) Then ExpectedBeat(0) = k + 1 : Exit For 'The beat that plans to put a correspondence
+                        ' The first bound above the draw selects the lane, e.g. a draw from
+                        ' RangeArray(1) up to RangeArray(2) gives lane 3.
+                        If RandomValue < RangeArray(k) Then ExpectedBeat(0) = k + 1 : Exit For 'The beat that plans to put a correspondence
                     Next 'correspondence plan
+                    If Data(Interval) = 0 Then ExpectedBeat(0) = 0
 
                     '2つ目以降のノーツ
                     If Data(Interval) >= 2 Then
@@ -209,7 +210,7 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                         For k As Integer = 0 To 6
-                            If RandomValue <= RangeArray(k) Then ExpectedBeat(1) = k + 1 : Exit For
+                            If RandomValue < RangeArray(k) Then ExpectedBeat(1) = k + 1 : Exit For
                         Next
                     Else
                         ExpectedBeat(1) = 0
@@ -236,7 +237,7 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                         For k As Integer = 0 To 6
-                            If RandomValue <= RangeArray(k) Then ExpectedBeat(2) = k + 1 : Exit For
+                            If RandomValue < RangeArray(k) Then ExpectedBeat(2) = k + 1 : Exit For
                         Next
                     Else
                         ExpectedBeat(2) = 0
@@ -265,7 +266,7 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                         For k As Integer = 0 To 6
-                            If RandomValue <= RangeArray(k) Then ExpectedBeat(3) = k + 1 : Exit For
+                            If RandomValue < RangeArray(k) Then ExpectedBeat(3) = k + 1 : Exit For
                         Next
                     Else
                         ExpectedBeat(3) = 0
@@ -296,7 +297,7 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                         For k As Integer = 0 To 6
-                            If RandomValue <= RangeArray(k) Then ExpectedBeat(4) = k + 1 : Exit For
+                            If RandomValue < RangeArray(k) Then ExpectedBeat(4) = k + 1 : Exit For
                         Next
                     Else
                         ExpectedBeat(4) = 0
@@ -329,7 +330,7 @@ Partial Public Class Form1
                             Exit Sub
                         End If
                         For k As Integer = 0 To 6
-                            If RandomValue <= RangeArray(k) Then ExpectedBeat(5) = k + 1 : Exit For
+                            If RandomValue < RangeArray(k) Then ExpectedBeat(5) = k + 1 : Exit For
                         Next
                     Else
                         ExpectedBeat(5) = 0
@@ -668,6 +669,10 @@ Partial Public Class Form1
                                 Next
                             End If
                         End If
+                    ElseIf N1 = 0 Then
+                        For k As Integer = 1 To 7
+                            Beats(k) = Beats(k) & "00"
+                        Next
                     End If
 
                     ' Carries the first slot's lanes forward so the next weighted draw sees them

@@ -6,6 +6,11 @@ Partial Public Class Form1
     ''' Holds 0 until DrawForm has been shown once, then 1.
     ''' </summary>
     Dim Form3_Open As Integer
+    ''' <summary>
+    ''' 0 while the form is being built and loaded, 1 after Load; Ck() acts only at 1.
+    ''' </summary>
+    Dim Formload As Integer
+    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Int32, ByVal lpFileName As String) As Int32
 
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents RadioButton4 As System.Windows.Forms.RadioButton
@@ -42,6 +47,52 @@ Partial Public Class Form1
     Friend WithEvents Label20 As System.Windows.Forms.Label
     Friend WithEvents CheckBox6 As System.Windows.Forms.CheckBox
     Friend WithEvents Label23 As System.Windows.Forms.Label
+
+    ''' <summary>
+    ''' Reads the note numbers back from the [Number] section that Form2 writes; a missing file or
+    ''' key gives State 0 and "01". The rows are split every two characters.
+    ''' </summary>
+    Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        X_State = Rv("State", "0")
+        X0 = Rv("Num0", "01")
+        For i As Integer = 1 To 4
+            Dim Row1 As String = Rv("Num1-" & i, "010101010101")
+            Dim Row3 As String = Rv("Num3-" & i, "010101")
+            For j As Integer = 0 To 5
+                X1(i, j) = Mid(Row1, 2 * j + 1, 2)
+            Next
+            For j As Integer = 0 To 2
+                X3(i, j) = Mid(Row3, 2 * j + 1, 2)
+            Next
+        Next
+        For i As Integer = 1 To 7
+            X2(i) = Rv("Num2-" & i, "01")
+        Next
+
+        ComboBox1.SelectedItem = "4"
+        ComboBox3.SelectedIndex = 0
+        DrawForm = New Form3
+        Formload = 1
+        Ck()
+    End Sub
+
+    ''' <summary>
+    ''' Reads one key of the [Number] section of RandomBMS.ini next to the executable.
+    ''' </summary>
+    Public Function Rv(ByVal KEY As String, ByVal DEF As String) As String 'iniファイル読み込み
+        Dim ininame As String = Application.StartupPath + "\RandomBMS.ini"
+        Dim V As New System.Text.StringBuilder(256)
+        GetPrivateProfileString("Number", KEY, DEF, V, V.Capacity, ininame)
+        Rv = V.ToString
+    End Function
+
+    ''' <summary>
+    ''' The preview cancels its own closing while The_End is 0, and that would cancel this one too.
+    ''' </summary>
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        The_End = 1
+        e.Cancel = False
+    End Sub
 
     ''' <summary>
     ''' Each mode reuses the same four spinners, labels and CheckBox1 with a different meaning and
@@ -248,7 +299,7 @@ Partial Public Class Form1
 
         ' Repeated notes combined with evening out has no generator, so Button1 stays disabled for
         ' that pair.
-        If ComboBox1.SelectedIndex = 0 Then
+        If ComboBox3.SelectedIndex = 0 Then
             If CheckBox1.Checked And CheckBox6.Checked Then
                 Button1.Text = "開発中"
                 Button1.Enabled = False
@@ -551,6 +602,40 @@ Partial Public Class Form1
                 Button1.Enabled = True
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' In staircase mode CheckBox1 is 転回する, which has no generator; elsewhere this applies the
+    ''' CheckBox6 rule.
+    ''' </summary>
+    Private Sub CheckBox1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles CheckBox1.CheckedChanged
+        If ComboBox3.SelectedIndex = 1 Then
+            If CheckBox1.Checked Or CheckBox5.Checked Then
+                Button1.Text = "開発中"
+                Button1.Enabled = False
+            Else
+                Button1.Text = "生成"
+                Button1.Enabled = True
+            End If
+        Else
+            CheckBox6_CheckedChanged(sender, e)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' In normal mode the group size enables the spinners of its beats, as the mode change does.
+    ''' </summary>
+    Private Sub RadioButton1_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, RadioButton4.CheckedChanged
+        If ComboBox3.SelectedIndex = 0 Then
+            NumericUpDown5.Enabled = RadioButton2.Checked Or RadioButton3.Checked Or RadioButton4.Checked
+            NumericUpDown6.Enabled = RadioButton3.Checked Or RadioButton4.Checked
+            NumericUpDown7.Enabled = RadioButton4.Checked
+        End If
+        Ck()
+    End Sub
+
+    Private Sub NumericUpDown1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles NumericUpDown1.ValueChanged, NumericUpDown2.ValueChanged, NumericUpDown3.ValueChanged, NumericUpDown4.ValueChanged, NumericUpDown5.ValueChanged, NumericUpDown6.ValueChanged, NumericUpDown7.ValueChanged, ComboBox1.SelectedIndexChanged, RadioButton5.CheckedChanged, RadioButton6.CheckedChanged, RadioButton7.CheckedChanged, RadioButton8.CheckedChanged, RadioButton9.CheckedChanged, RadioButton10.CheckedChanged
+        Ck()
     End Sub
 
 End Class

@@ -551,6 +551,7 @@ Partial Public Class Form1
 
                 Dim Post_Array(1) As Decimal
                 WP_Bunsi = TextBox3.Text
+                WP_Bunsi = WP_Bunsi.PadLeft(2, "0"c)
 
                 ' Scratch hits in this measure, e.g. "8分" in 3/4 gives 8 × 3 / 4 = 6.
                 WP_Comment = S_Interval * Bunshi / Bunbo

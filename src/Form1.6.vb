@@ -132,9 +132,9 @@ Partial Public Class Form1
         For k = 1 To Measure
             For i = 1 To Ln
                 ' Nyenumber carries on across measures and is never reset, so chord sizes cycle
-                ' N1, N2, N3 through the whole output. Only the very first step takes the Lastnote
-                ' = 0 path.
-                If Nyenumber <> 1 Then
+                ' N1, N2, N3 through the whole output. Only the very first step, when it has
+                ' notes, takes the Lastnote = 0 path.
+                If Nyenumber <> 1 OrElse N1 = 0 Then
                     If Nyenumber Mod 3 = 1 Then
                         Lastnote = 1
                     ElseIf Nyenumber Mod 3 = 2 Then

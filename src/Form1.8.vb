@@ -116,13 +116,14 @@ Partial Public Class Form1
         Note_Index(0, 4) = 0
         For i = 1 To Len
             ' The branches below add one cell per lane per step, which keeps the seven lane lines
-            ' the same length. With X_State outside 0 to 2, or N1 outside 1 to 6 on the first
-            ' step, a step adds nothing.
+            ' the same length. With X_State outside 0 to 2, or N1 above 6 on the first step, a
+            ' step adds nothing.
             For j = 1 To Step_Count
                 ' i1 counts every step of every measure and is never reset per measure, so the
                 ' beat cycle carries across measure boundaries. With 6 steps per measure, the
-                ' second measure starts on beat 3. Only the very first step gets Index_X = 0.
-                If i1 <> 1 Then
+                ' second measure starts on beat 3. Only the very first step, when it has notes,
+                ' gets Index_X = 0.
+                If i1 <> 1 OrElse N1 = 0 Then
                     If i1 Mod 4 = 1 Then
                         Index_X = 1
                     ElseIf i1 Mod 4 = 2 Then
@@ -468,13 +469,12 @@ Partial Public Class Form1
                             End If
                         End If
                     End If
-                    ' N01 is read from index 1 and N06 from index 0, hence the shift.
-                    N06(0) = N01(1)
-                    N06(1) = N01(2)
-                    N06(2) = N01(3)
-                    N06(3) = N01(4)
-                    N06(4) = N01(5)
-                    N06(5) = N01(6)
+                    ' N01 is read from index 1 and N05 from index 0, hence the shift. N06 held the
+                    ' draw and is cleared, so the next step finds no stale ranks in it.
+                    For z As Integer = 0 To 5
+                        N05(z) = N01(z + 1)
+                        N06(z) = 0
+                    Next
                 End If
                 i1 += 1
             Next

@@ -672,7 +672,6 @@ Partial Class Form2
         'Form2
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(371, 399)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Button1)
