@@ -56,7 +56,6 @@ Public Class DialogTests
             Dim cells = Enumerable.Range(0, line.Length \ 2).Select(Function(i) line.Substring(2 * i, 2))
             Assert.Equal({"00", If(lane = "11", "A1", "07")}, cells.Distinct().OrderBy(Function(c) c, StringComparer.Ordinal))
         Next
-        IO.Directory.Delete(Folder, True)
     End Sub
 
     <Fact>

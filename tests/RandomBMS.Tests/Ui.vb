@@ -100,7 +100,10 @@ Module Ui
     End Sub
 End Module
 
-''' <summary>Closes every form a test leaves open, so that one failing test does not fail the next.</summary>
+''' <summary>
+''' Closes every form a test leaves open, so that one failing test does not fail the next, and
+''' removes the test's folder.
+''' </summary>
 Public MustInherit Class FormTest
     Implements IDisposable
 
@@ -109,5 +112,6 @@ Public MustInherit Class FormTest
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             f.Close()
         Next
+        If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)
     End Sub
 End Class
