@@ -131,8 +131,8 @@ Partial Public Class Form1
         ' 0 and every lane line is empty.
         t = Int(n * tty / tus)
         ' scm is never reset per measure, so only the very first cell of the whole run, when it has
-        ' notes, takes the first-note branch. Every later cell, including the first cell of each measure, avoids
-        ' the lanes of the cell before.
+        ' notes, takes the first-note branch. Every later cell, including the first cell of each
+        ' measure, avoids the lanes of the cell before.
         scm = 1
 
         'ベース譜面作成

@@ -152,7 +152,8 @@ Partial Public Class Form1
             For iBeat = 1 To Temp
 
                 ' dI equals 1 only on the very first step of the call. Only that step, when it has
-                ' notes, draws lanes freely; every later step draws from the lanes the previous step left empty.
+                ' notes, draws lanes freely; every later step draws from the lanes the previous step
+                ' left empty.
                 If dI <> 1 OrElse N1 = 0 Then
                     If (dI Mod 2) = 1 Then
                         aiNoteData = 1
