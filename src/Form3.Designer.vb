@@ -37,6 +37,7 @@ Partial Class Form3
         '
         'Button1
         '
+        Me.Button1.BackColor = System.Drawing.SystemColors.Control
         Me.Button1.ForeColor = System.Drawing.Color.Black
         Me.Button1.Location = New System.Drawing.Point(16, 408)
         Me.Button1.Name = "Button1"
@@ -55,6 +56,7 @@ Partial Class Form3
         '
         'Button2
         '
+        Me.Button2.BackColor = System.Drawing.SystemColors.Control
         Me.Button2.ForeColor = System.Drawing.Color.Black
         Me.Button2.Location = New System.Drawing.Point(16, 437)
         Me.Button2.Name = "Button2"
@@ -75,6 +77,7 @@ Partial Class Form3
         '
         'ButtonU
         '
+        Me.ButtonU.BackColor = System.Drawing.SystemColors.Control
         Me.ButtonU.ForeColor = System.Drawing.Color.Black
         Me.ButtonU.Location = New System.Drawing.Point(9, 200)
         Me.ButtonU.Name = "ButtonU"
@@ -85,6 +88,7 @@ Partial Class Form3
         '
         'ButtonD
         '
+        Me.ButtonD.BackColor = System.Drawing.SystemColors.Control
         Me.ButtonD.ForeColor = System.Drawing.Color.Black
         Me.ButtonD.Location = New System.Drawing.Point(9, 250)
         Me.ButtonD.Name = "ButtonD"
@@ -95,6 +99,7 @@ Partial Class Form3
         '
         'Button_Bottom
         '
+        Me.Button_Bottom.BackColor = System.Drawing.SystemColors.Control
         Me.Button_Bottom.ForeColor = System.Drawing.Color.Black
         Me.Button_Bottom.Location = New System.Drawing.Point(9, 308)
         Me.Button_Bottom.Name = "Button_Bottom"
@@ -105,6 +110,7 @@ Partial Class Form3
         '
         'Button_Top
         '
+        Me.Button_Top.BackColor = System.Drawing.SystemColors.Control
         Me.Button_Top.ForeColor = System.Drawing.Color.Black
         Me.Button_Top.Location = New System.Drawing.Point(9, 142)
         Me.Button_Top.Name = "Button_Top"
@@ -115,6 +121,7 @@ Partial Class Form3
         '
         'ButtonD5
         '
+        Me.ButtonD5.BackColor = System.Drawing.SystemColors.Control
         Me.ButtonD5.ForeColor = System.Drawing.Color.Black
         Me.ButtonD5.Location = New System.Drawing.Point(9, 279)
         Me.ButtonD5.Name = "ButtonD5"
@@ -125,6 +132,7 @@ Partial Class Form3
         '
         'ButtonU5
         '
+        Me.ButtonU5.BackColor = System.Drawing.SystemColors.Control
         Me.ButtonU5.ForeColor = System.Drawing.Color.Black
         Me.ButtonU5.Location = New System.Drawing.Point(9, 171)
         Me.ButtonU5.Name = "ButtonU5"
