@@ -163,18 +163,17 @@ Partial Public Class Form1
                 ' × 4 ÷ 4 ÷ 2 = 24.
                 X3 = Kamen * (T1 + T2) * Bunshi / Bunbo / 2
 
-                ' The check is whether slots per measure × measure count (Max − gosu + 1,
-                ' inclusive) fill whole 2-beat cycles. For example, 8×1×3 = 24 and 24 mod (2×4) =
+                ' The check is whether slots per measure × measure count (Max, as the generators
+                ' read it) fill whole 2-beat cycles. For example, 8×1×3 = 24 and 24 mod (2×4) =
                 ' 0, but 4×1×3 = 12 and 12 mod 8 = 4.
                 Dim a As Decimal = New [Decimal](Kamen * Bunshi)
                 Dim b As Decimal = New [Decimal](2 * Bunbo)
-                Dim d As Decimal = New [Decimal](Max - gosu + 1)
+                Dim d As Decimal = New [Decimal](Max)
 
                 If Decimal.Compare(Decimal.Remainder(Decimal.Multiply(a, d), b), New Decimal(0)) = 0 Then
                     ErrorProvider1.SetError(Label9, Nothing)
                 Else
                     ErrorProvider1.SetError(Label9, "2ビート指定のときは、(譜面の間隔)×(拍子の分子)÷(拍子の分母)、小節数 のいずれかを2の倍数にしてください！！")
-                    ErrorProvider1.SetError(Label9, Nothing)
                 End If
             ElseIf Begin = 3 Then  '3だったら
                 Dim a As Decimal = New [Decimal](Kamen * Bunshi)
@@ -187,11 +186,10 @@ Partial Public Class Form1
                     ErrorProvider1.SetError(Label9, Nothing)
                 Else
                     X3 = Math.Round(Kamen * Bunshi * (T1 + T2 + T3) / Bunbo / 3, 3)  '3ビート指定でベースノーツ数割り切れない
-                    If (Max - gosu + 1) Mod 3 = 0 Then
+                    If Max Mod 3 = 0 Then
                         ErrorProvider1.SetError(Label9, Nothing)
                     Else
                         ErrorProvider1.SetError(Label9, "3ビート指定のときは、(譜面の間隔)×(拍子の分子)÷(拍子の分母)、小節数 のいずれかを3の倍数にしてください！！")
-                        ErrorProvider1.SetError(Label9, Nothing)
                     End If
 
                     ' Int drops a fractional slot count, so only whole slots per measure are
@@ -267,13 +265,12 @@ Partial Public Class Form1
                 Dim a As Decimal = New [Decimal](Kamen * Bunshi)
                 Dim b As Decimal = New [Decimal](4 * Bunbo)
 
-                Dim d As Decimal = New [Decimal](Max - gosu + 1)
+                Dim d As Decimal = New [Decimal](Max)
 
                 If Decimal.Compare(Decimal.Remainder(Decimal.Multiply(a, d), b), New Decimal(0)) = 0 Then
                     ErrorProvider1.SetError(Label9, Nothing)
                 Else
                     ErrorProvider1.SetError(Label9, "4ビート指定のときは、(譜面の間隔)×(拍子の分子)÷(拍子の分母)、小節数 のいずれかを4の倍数してください！！")
-                    ErrorProvider1.SetError(Label9, Nothing)
                 End If
             End If
             '発狂スケール用
@@ -561,7 +558,9 @@ Partial Public Class Form1
             End If
         ElseIf ComboBox3.SelectedIndex = 1 Then 'BPMBoo既知
             ' Here only T1 is used, read straight from the control as a Decimal, so fractions are
-            ' kept. The pattern, Begin and the divisibility checks do not apply.
+            ' kept. The pattern, Begin and the divisibility checks do not apply, so a warning left
+            ' from normal mode is cleared.
+            ErrorProvider1.SetError(Label9, Nothing)
             X3 = Decimal.Divide(Decimal.Multiply(Decimal.Multiply(New Decimal(Kamen), NumericUpDown4.Value), New Decimal(Bunshi)), New Decimal(Bunbo))
             TotalN = Decimal.Multiply(X3, New Decimal(Max))
 

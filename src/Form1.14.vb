@@ -101,10 +101,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ComboBox3_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBox3.SelectedIndexChanged
         If ComboBox3.SelectedIndex = 0 Then
-            If CheckBox5.Checked = False Then
-                Button1.Text = "生成"
-                Button1.Enabled = True
-            End If
+            Button1.Text = "生成"
+            Button1.Enabled = True
             Label12.Text = "通常モード"
             Label12.ForeColor = Color.Black
             If RadioButton1.Checked Then

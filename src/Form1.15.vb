@@ -159,6 +159,9 @@ Partial Public Class Form1
         Else
             J_First = 7
         End If
+        ' A pair's upper note J + 1 + Interval must stay on lane 7, so a start lane above the top
+        ' wall starts on it.
+        If N = 2 AndAlso J_First > 6 - Interval Then J_First = 6 - Interval
 
 
         For M As Integer = 1 To WeightingFlat
@@ -437,8 +440,9 @@ Partial Public Class Form1
                                     S_Count = -3
                                 Else
                                     ' Only start lanes 1, 2, 4 and 5 are handled here. Any other
-                                    ' start lane only shows this message.
+                                    ' start lane shows this message and stops.
                                     MsgBox("[エラー]　3ノーツ & 間隔0 → 1,2,4,5 ")
+                                    Exit Sub
 
                                 End If
                             End If
@@ -456,9 +460,13 @@ Partial Public Class Form1
                             If S_Vice >= Minimum Then
                                 K1 = Rnd() * 100
                                 If K1 < WP_Add Then
+                                    S_Vice = S_Vice + 1
                                 Else
                                     S_Count = -S_Count
+                                    S_Vice = 0
                                 End If
+                            Else
+                                S_Vice = S_Vice + 1
                             End If
 
                         ElseIf J = 3 Then
@@ -488,6 +496,7 @@ Partial Public Class Form1
 
                             Else
                                 MsgBox("[エラー]　3ノーツ & 間隔1 → 1,2,3 ")
+                                Exit Sub
 
                             End If
                         Else

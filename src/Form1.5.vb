@@ -689,7 +689,7 @@ Partial Public Class Form1
                     w0 = 3
                 ElseIf A >= 16 AndAlso A <= 18 Then
                     w0 = 4
-                ElseIf A = 19 OrElse A <= 20 Then
+                ElseIf A = 19 OrElse A = 20 Then
                     w0 = 5
                 ElseIf A = 21 Then
                     w0 = 6

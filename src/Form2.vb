@@ -133,8 +133,9 @@ Public Class Form2
         ' keeps typed values from being longer than two.
         X0 = TextBox1_0.Text.PadLeft(2, "0"c)
         Dim OWN As Form1 = Me.Owner
-        ' Only index 0 writes the group boxes to X1, and only index 1 writes them to X3.
-        If OWN.ComboBox3.SelectedIndex = 0 Then
+        ' Index 0 or 2 writes the group boxes to X1, as Load fills them, and index 1 writes them
+        ' to X3.
+        If (OWN.ComboBox3.SelectedIndex = 0) OrElse (OWN.ComboBox3.SelectedIndex = 2) Then
             X1(1, 0) = TextBox1.Text.PadLeft(2, "0"c)
             X1(1, 1) = TextBox2.Text.PadLeft(2, "0"c)
             X1(1, 2) = TextBox3.Text.PadLeft(2, "0"c)

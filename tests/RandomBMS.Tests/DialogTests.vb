@@ -7,11 +7,11 @@ Public Class DialogTests
     Public Sub CopyPutsTheChartOnTheClipboardAndSaysSo()
         Dim f = Start()
         Clipboard.SetText("before")
-        Assert.False(Answering(AddressOf f.Button2.PerformClick, Sub(box) box.Close()))
+        Assert.Equal(0, Answering(AddressOf f.Button2.PerformClick, Sub(box) box.Close()))
         Assert.Equal("before", Clipboard.GetText())
 
         f.Button1.PerformClick()
-        Assert.True(Answering(AddressOf f.Button2.PerformClick, Sub(box) box.Close()))
+        Assert.Equal(1, Answering(AddressOf f.Button2.PerformClick, Sub(box) box.Close()))
         Assert.Equal(f.TextBox1.Text, Clipboard.GetText())
     End Sub
 

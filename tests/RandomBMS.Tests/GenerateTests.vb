@@ -104,6 +104,28 @@ Public Class GenerateTests
         For s = 1 To all.Count - 1
             Assert.Equal(1, Math.Abs(all(s)(0) - all(s - 1)(0)))
         Next
+
+        ' A pair 2 lanes apart that would pass lane 7 from lane 5 starts on the top wall, 4 and 7.
+        f.ComboBox3.SelectedIndex = 0
+        f.NumericUpDown4.Value = 2
+        f.ComboBox3.SelectedIndex = 1
+        f.NumericUpDown5.Value = 2
+        f.RadioButton11.Checked = True
+        f.Button1.PerformClick()
+        all = Steps(f, 1, 8, Keys)
+        Assert.Equal({4, 7}, all(0))
+        AssertChords(all, {2})
+
+        ' Three notes from a start lane they cannot take ask once and write nothing.
+        f.ComboBox3.SelectedIndex = 0
+        f.NumericUpDown4.Value = 3
+        f.ComboBox3.SelectedIndex = 1
+        For Each choice In {(Interval:=0, Lane:=f.RadioButton3), (Interval:=1, Lane:=f.RadioButton11)}
+            f.NumericUpDown5.Value = choice.Interval
+            choice.Lane.Checked = True
+            Assert.Equal(1, Answering(AddressOf f.Button1.PerformClick, Sub(box) box.Close()))
+            Assert.Equal("", f.TextBox1.Text)
+        Next
     End Sub
 
     <Fact>
@@ -144,7 +166,7 @@ Public Class GenerateTests
 
         ' An interval the code does not know only asks for one.
         f.ComboBox2.SelectedIndex = -1
-        Assert.True(Answering(AddressOf f.Button1.PerformClick, Sub(box) box.Close()))
+        Assert.Equal(1, Answering(AddressOf f.Button1.PerformClick, Sub(box) box.Close()))
         Assert.Equal("", f.TextBox1.Text)
     End Sub
 
@@ -172,13 +194,13 @@ Public Class GenerateTests
         Assert.False(f.RadioButton13.Visible Or f.GroupBox8.Visible)
         Assert.False(f.Button1.Enabled)
 
-        ' 交互 has no generator; bass with 縦連許可 writes the placeholder.
+        ' 交互 has no generator; back in 通常, bass checked there with 縦連許可 writes the placeholder.
         f.CheckBox6.Checked = False
         f.ComboBox3.SelectedIndex = 2
         Assert.Equal("交互モード", f.Label12.Text)
         Assert.False(f.Button1.Enabled)
-        f.ComboBox3.SelectedIndex = 0
         f.CheckBox5.Checked = True
+        f.ComboBox3.SelectedIndex = 0
         f.Button1.PerformClick()
         Assert.Equal("開発中です...", f.TextBox1.Text)
     End Sub

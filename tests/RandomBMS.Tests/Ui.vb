@@ -30,14 +30,14 @@ Module Ui
         Return f
     End Function
 
-    ''' <summary>Clicks, answering the modal dialog it opens, if any, with answer; returns whether one opened.</summary>
-    Function Answering(click As Action, answer As Action(Of Form)) As Boolean
-        Dim seen As Boolean
+    ''' <summary>Clicks, answering each modal dialog it opens with answer; returns how many opened.</summary>
+    Function Answering(click As Action, answer As Action(Of Form)) As Integer
+        Dim seen As New List(Of Form)
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each o As Form In Application.OpenForms
-                                   If o.Modal AndAlso Not seen Then
-                                       seen = True
+                                   If o.Modal AndAlso Not seen.Contains(o) Then
+                                       seen.Add(o)
                                        answer(o)
                                        Exit For
                                    End If
@@ -46,7 +46,7 @@ Module Ui
         t.Start()
         click()
         t.Dispose()
-        Return seen
+        Return seen.Count
     End Function
 
     ''' <summary>The data of each line of measure m in the output, by channel.</summary>
