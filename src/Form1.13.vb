@@ -65,7 +65,7 @@ Partial Public Class Form1
         Dim NUexall As Decimal
         Dim RealTN As Decimal
         Dim TotalN As Decimal
-        Dim Begin, Max, Bunshi, Bunbo, Kamen, S4, gosu, T1, T2, T3, T4, saraNotes As Integer
+        Dim Begin, Max, Bunshi, Bunbo, Kamen, S4, T1, T2, T3, T4, saraNotes As Integer
         Dim TLN4, hosei, Mod3 As Integer
         Dim SaraBoo As Boolean
         Dim A1, A2, A3, X3 As Decimal
@@ -81,7 +81,6 @@ Partial Public Class Form1
         ' Bunbo is converted implicitly from the combo text. The text must be a whole number or
         ' the conversion throws.
         Bunbo = ComboBox1.Text
-        gosu = Convert.ToInt32(NumericUpDown2.Value)
         Max = Convert.ToInt32(NumericUpDown3.Value)
         T1 = Convert.ToInt32(NumericUpDown4.Value)
         T2 = Convert.ToInt32(NumericUpDown5.Value)
