@@ -2,57 +2,57 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Appends Scratch_0byoshi measures of random notes to TextBox1, starting at measure number
+    ''' Appends Measure_Count measures of random notes to TextBox1, starting at measure number
     ''' NumericUpDown2. The pattern depends on N1, and the scratch lane is added when CheckBox4 is
     ''' checked. Existing text is kept.
     ''' </summary>
     Sub Beats_1_Tateren(ByVal N1 As Integer)
-        Dim Tateren_Susefor As Integer
-        Dim Tateren_Beats As Integer
-        Dim Tateren_HitNum As Integer
+        Dim Tateren_Steps As Integer
+        Dim Beat_Unit As Integer
+        Dim Measure_Number As Integer
         Dim t1, t_1 As Integer
         Dim t2 As Decimal
         Dim t3 As Integer
         Dim t4 As Integer
 
-        Dim Scratch_0byoshi As Integer
-        Dim Scratch_basenum As String
+        Dim Measure_Count As Integer
+        Dim Measure_Text As String
         Dim Key_base As String
         Dim Scratch_base As String
         Dim Strnum() As String
-        Dim Isaac() As Integer
-        Dim Nichadayo() As Decimal
+        Dim Lanes() As Integer
+        Dim Scratch_Split() As Decimal
 
-        Dim onboardnum As Integer
-        Dim ScratchBeats_Susefor As Decimal
+        Dim Scratch_Phase As Integer
+        Dim ScratchBeats_Steps As Decimal
         Dim ScratchBeats As Decimal
-        Dim onboard As Integer
-        Dim onboard_Beats As Integer
+        Dim Measure_Beats As Integer
+        Dim Grid As Integer
 
 
-        onboard = Convert.ToInt32(NumericUpDown1.Value)
+        Measure_Beats = Convert.ToInt32(NumericUpDown1.Value)
         ' CInt throws InvalidCastException when ComboBox1.Text is not numeric.
-        Tateren_Beats = CInt(ComboBox1.Text)
-        Tateren_HitNum = Convert.ToInt32(NumericUpDown2.Value)
-        Scratch_0byoshi = Convert.ToInt32(NumericUpDown3.Value)
+        Beat_Unit = CInt(ComboBox1.Text)
+        Measure_Number = Convert.ToInt32(NumericUpDown2.Value)
+        Measure_Count = Convert.ToInt32(NumericUpDown3.Value)
 
-        ' With no button checked, onboard_Beats stays 0 and no lane cells are produced.
+        ' With no button checked, Grid stays 0 and no lane cells are produced.
         If RadioButton5.Checked = True Then
-            onboard_Beats = 4
+            Grid = 4
         ElseIf RadioButton6.Checked = True Then
-            onboard_Beats = 8
+            Grid = 8
         ElseIf RadioButton7.Checked = True Then
-            onboard_Beats = 12
+            Grid = 12
         ElseIf RadioButton8.Checked = True Then
-            onboard_Beats = 16
+            Grid = 16
         ElseIf RadioButton9.Checked = True Then
-            onboard_Beats = 24
+            Grid = 24
         ElseIf RadioButton10.Checked = True Then
-            onboard_Beats = 32
+            Grid = 32
         End If
 
         ' Pads to three digits, so 5 gives "005". Numbers of 1000 and up keep all their digits.
-        Scratch_basenum = String.Format("{0:000}", Tateren_HitNum)
+        Measure_Text = String.Format("{0:000}", Measure_Number)
         '基礎小節番号取得
 
         ReDim Strnum(7)
@@ -76,31 +76,31 @@ Partial Public Class Form1
             Dim itemvalue As String = ComboBox2.Text
             Select Case itemvalue
                 Case "8小節"
-                    ScratchBeats = CDec(0.125)
+                    ScratchBeats = 0.125D
                 Case "4小節"
-                    ScratchBeats = CDec(0.25)
+                    ScratchBeats = 0.25D
                 Case "2小節"
-                    ScratchBeats = CDec(0.5)
+                    ScratchBeats = 0.5D
                 Case "1小節"
-                    ScratchBeats = CDec(1)
+                    ScratchBeats = 1
                 Case "2分"
-                    ScratchBeats = CDec(2)
+                    ScratchBeats = 2
                 Case "3分"
-                    ScratchBeats = CDec(3)
+                    ScratchBeats = 3
                 Case "4分"
-                    ScratchBeats = CDec(4)
+                    ScratchBeats = 4
                 Case "6分"
-                    ScratchBeats = CDec(6)
+                    ScratchBeats = 6
                 Case "8分"
-                    ScratchBeats = CDec(8)
+                    ScratchBeats = 8
                 Case "12分"
-                    ScratchBeats = CDec(12)
+                    ScratchBeats = 12
                 Case "16分"
-                    ScratchBeats = CDec(16)
+                    ScratchBeats = 16
                 Case "24分"
-                    ScratchBeats = CDec(24)
+                    ScratchBeats = 24
                 Case "32分"
-                    ScratchBeats = CDec(32)
+                    ScratchBeats = 32
                 Case Else
                     MsgBox("スクラッチの間隔を選んでください。")
                     Exit Sub
@@ -109,9 +109,9 @@ Partial Public Class Form1
             ScratchBeats = 0
         End If
 
-        ' Set once before the measure loop and never reset, so the scratch cycle of the loop at
-        ' 409 carries on across measure boundaries.
-        onboardnum = 1
+        ' Set once before the measure loop and never reset, so the uneven scratch cycle carries on
+        ' across measure boundaries.
+        Scratch_Phase = 1
 
         Scratch_base = TextBox3.Text
         ' Same padding as Key_base.
@@ -122,18 +122,18 @@ Partial Public Class Form1
 
         ' Two-character cells each lane gets per measure. Int drops any remainder. Example: 16 * 4
         ' / 16 gives 4, and 12 * 1 / 8 gives 1.
-        Tateren_Susefor = Int(onboard_Beats * onboard / Tateren_Beats)
+        Tateren_Steps = Int(Grid * Measure_Beats / Beat_Unit)
 
         t3 = 0
-        ' Isaac(2) is set and read only by the three-lane patterns.
-        ReDim Isaac(2)
+        ' Lanes(2) is set and read only by the three-lane patterns.
+        ReDim Lanes(2)
         ' One pass per measure. A count of 0 or less appends nothing.
-        For t1 = 1 To Scratch_0byoshi Step 1
+        For t1 = 1 To Measure_Count Step 1
             ' N1 1 is one note. N1 2 is a pair and N1 3 is a triple. N1 5 and N1 4 fill every lane
             ' except that pair or triple, and N1 6 fills every lane but one. Any other value
             ' leaves all lanes empty, so only channel headers and any scratch line are written.
             If N1 = 1 Then
-                For t_1 = 1 To Tateren_Susefor Step 1
+                For t_1 = 1 To Tateren_Steps Step 1
                     'N1が1の場合 タテレン
 
                     '仮決定乱数の発生
@@ -159,7 +159,7 @@ Partial Public Class Form1
                 Next
             ElseIf N1 = 6 Then
                 'すかすか地獄
-                For t_1 = 1 To Tateren_Susefor Step 1
+                For t_1 = 1 To Tateren_Steps Step 1
                     ' Rnd is in [0, 1), so this yields 1 to 7.
                     t3 = Int(Rnd() * 7 + 1)
                     Strnum(t3) &= "00"
@@ -191,52 +191,52 @@ Partial Public Class Form1
             ElseIf N1 = 2 OrElse N1 = 5 Then
                 '2つのレーンの残り5つを休符
                 '縦連は予めBMSを入力しておかないと連鍵になっちゃう連発する。
-                For t_1 = 1 To Tateren_Susefor Step 1
+                For t_1 = 1 To Tateren_Steps Step 1
                     ' The 21 values map one to one onto the 21 pairs of the seven lanes, so every
-                    ' pair is equally likely. Isaac(0) is always the lower lane. For example, 1
+                    ' pair is equally likely. Lanes(0) is always the lower lane. For example, 1
                     ' gives lanes 1 and 2, 7 gives 2 and 3, and 21 gives 6 and 7.
                     t3 = Int(Rnd() * 21 + 1)
 
                     '仮決定乱数にて2つのレーンを決定
                     If t3 >= 1 AndAlso t3 <= 6 Then
                         '110
-                        Isaac(0) = 1
+                        Lanes(0) = 1
                     ElseIf t3 >= 7 AndAlso t3 <= 11 Then
                         '1_10
-                        Isaac(0) = 2
+                        Lanes(0) = 2
                     ElseIf t3 >= 12 AndAlso t3 <= 15 Then
                         '11__0
-                        Isaac(0) = 3
+                        Lanes(0) = 3
                     ElseIf t3 >= 16 AndAlso t3 <= 18 Then
                         '110__0
-                        Isaac(0) = 4
+                        Lanes(0) = 4
                     ElseIf t3 = 19 OrElse t3 <= 20 Then
                         '11_00
-                        Isaac(0) = 5
+                        Lanes(0) = 5
                     ElseIf t3 = 21 Then
                         '11000
-                        Isaac(0) = 6
+                        Lanes(0) = 6
                     End If
 
                     Select Case t3
                         Case 1
-                            Isaac(1) = 2
+                            Lanes(1) = 2
                         Case 2, 7
-                            Isaac(1) = 3
+                            Lanes(1) = 3
                         Case 3, 8, 12
-                            Isaac(1) = 4
+                            Lanes(1) = 4
                         Case 4, 9, 13, 16
-                            Isaac(1) = 5
+                            Lanes(1) = 5
                         Case 5, 10, 14, 17, 19
-                            Isaac(1) = 6
+                            Lanes(1) = 6
                         Case 6, 11, 15, 18, 20, 21
-                            Isaac(1) = 7
+                            Lanes(1) = 7
                     End Select
 
                     If N1 = 2 Then
                         If X_State = 0 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= Key_base
                                 Else
                                     Strnum(t4) &= "00"
@@ -245,7 +245,7 @@ Partial Public Class Form1
                         ElseIf X_State = 1 Then
                             Dim t5 As Integer = 0
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= X1(1, t5)
                                     t5 += 1
                                 Else
@@ -254,7 +254,7 @@ Partial Public Class Form1
                             Next
                         ElseIf X_State = 2 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= X2(t4)
                                 Else
                                     Strnum(t4) &= "00"
@@ -265,7 +265,7 @@ Partial Public Class Form1
                         '縦連は予めBMSを入力しておかないと連鍵になっちゃう連発する。
                         If X_State = 0 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= Key_base
@@ -274,7 +274,7 @@ Partial Public Class Form1
                         ElseIf X_State = 1 Then
                             Dim t5 As Integer = 0
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= X1(1, t5)
@@ -283,7 +283,7 @@ Partial Public Class Form1
                             Next
                         ElseIf X_State = 2 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= X2(t4)
@@ -293,54 +293,54 @@ Partial Public Class Form1
                     End If
                 Next
             ElseIf N1 = 3 OrElse N1 = 4 Then
-                For t_1 = 1 To Tateren_Susefor Step 1
-                    ' The 35 values map one to one onto the 35 three-lane sets, with Isaac(0) <
-                    ' Isaac(1) < Isaac(2). Lanes 1 to 5 start 15, 10, 6, 3 and 1 sets. For
+                For t_1 = 1 To Tateren_Steps Step 1
+                    ' The 35 values map one to one onto the 35 three-lane sets, with Lanes(0) <
+                    ' Lanes(1) < Lanes(2). Lanes 1 to 5 start 15, 10, 6, 3 and 1 sets. For
                     ' example, 1 gives lanes 1, 2 and 3, and 35 gives lanes 5, 6 and 7.
                     t3 = Int(Rnd() * 35 + 1)
 
                     If t3 >= 1 AndAlso t3 <= 15 Then
                         'Aを決定レーン1
-                        Isaac(0) = 1
+                        Lanes(0) = 1
                     ElseIf t3 >= 16 AndAlso t3 <= 25 Then
-                        Isaac(0) = 2
+                        Lanes(0) = 2
                     ElseIf t3 >= 26 AndAlso t3 <= 31 Then
-                        Isaac(0) = 3
+                        Lanes(0) = 3
                     ElseIf t3 >= 32 AndAlso t3 <= 34 Then
-                        Isaac(0) = 4
+                        Lanes(0) = 4
                     ElseIf t3 = 35 Then
-                        Isaac(0) = 5
+                        Lanes(0) = 5
                     End If
                     Select Case t3
                         Case 1, 2, 3, 4, 5
-                            Isaac(1) = 2
+                            Lanes(1) = 2
                         Case 6, 7, 8, 9, 16, 17, 18, 19
-                            Isaac(1) = 3
+                            Lanes(1) = 3
                         Case 10, 11, 12, 20, 21, 22, 26, 27, 28
-                            Isaac(1) = 4
+                            Lanes(1) = 4
                         Case 13, 14, 23, 24, 29, 30, 32, 33
-                            Isaac(1) = 5
+                            Lanes(1) = 5
                         Case 15, 25, 31, 34, 35
-                            Isaac(1) = 6
+                            Lanes(1) = 6
                     End Select
 
                     Select Case t3
                         Case 1
-                            Isaac(2) = 3
+                            Lanes(2) = 3
                         Case 2, 6, 16
-                            Isaac(2) = 4
+                            Lanes(2) = 4
                         Case 3, 7, 10, 17, 20, 26
-                            Isaac(2) = 5
+                            Lanes(2) = 5
                         Case 4, 8, 11, 13, 18, 21, 23, 27, 29, 32
-                            Isaac(2) = 6
+                            Lanes(2) = 6
                         Case 5, 9, 12, 14, 15, 19, 22, 24, 25, 28, 30, 31, 33, 34, 35
-                            Isaac(2) = 7
+                            Lanes(2) = 7
                     End Select
 
                     If N1 = 3 Then
                         If X_State = 0 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= Key_base
                                 Else
                                     Strnum(t4) &= "00"
@@ -349,7 +349,7 @@ Partial Public Class Form1
                         ElseIf X_State = 1 Then
                             Dim t5 As Integer = 0
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= X1(1, t5)
                                     t5 += 1
                                 Else
@@ -358,7 +358,7 @@ Partial Public Class Form1
                             Next
                         ElseIf X_State = 2 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= X2(t4)
                                 Else
                                     Strnum(t4) &= "00"
@@ -368,7 +368,7 @@ Partial Public Class Form1
                     ElseIf N1 = 4 Then
                         If X_State = 0 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= Key_base
@@ -377,7 +377,7 @@ Partial Public Class Form1
                         ElseIf X_State = 1 Then
                             Dim t5 As Integer = 0
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= X1(1, t5)
@@ -386,7 +386,7 @@ Partial Public Class Form1
                             Next
                         ElseIf X_State = 2 Then
                             For t4 = 1 To 7 Step 1
-                                If Isaac(0) = t4 OrElse Isaac(1) = t4 OrElse Isaac(2) = t4 Then
+                                If Lanes(0) = t4 OrElse Lanes(1) = t4 OrElse Lanes(2) = t4 Then
                                     Strnum(t4) &= "00"
                                 Else
                                     Strnum(t4) &= X2(t4)
@@ -399,46 +399,46 @@ Partial Public Class Form1
 
             ' Lanes 1 to 5 go to channels 11 to 15, and lanes 6 and 7 go to 18 and 19. Channel 16
             ' is the scratch line below, and channel 17 is never written.
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "11:" & Strnum(1) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "12:" & Strnum(2) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "13:" & Strnum(3) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "14:" & Strnum(4) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "15:" & Strnum(5) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "11:" & Strnum(1) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "12:" & Strnum(2) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "13:" & Strnum(3) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "14:" & Strnum(4) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "15:" & Strnum(5) & vbCrLf
 
             'スクラッチチャンネルの確定
             If CheckBox4.Checked = True Then
-                TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "16:"
+                TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "16:"
 
-                ReDim Nichadayo(1)
+                ReDim Scratch_Split(1)
                 ' Scratch cells per measure, in the same units as the key lanes. Example:
-                ' ScratchBeats 8, onboard 4 and Tateren_Beats 16 give 2.
-                ScratchBeats_Susefor = (ScratchBeats * (onboard)) / Tateren_Beats
+                ' ScratchBeats 8, Measure_Beats 4 and Beat_Unit 16 give 2.
+                ScratchBeats_Steps = (ScratchBeats * (Measure_Beats)) / Beat_Unit
 
                 ' Mod 1 = 0 holds only for a whole count, and only then does every cell carry a
                 ' note.
-                If ScratchBeats >= 2 AndAlso ScratchBeats_Susefor Mod 1 = 0 Then
+                If ScratchBeats >= 2 AndAlso ScratchBeats_Steps Mod 1 = 0 Then
                     '2つ以上の拍かどうか、そしてスクラッチの間隔が整数になるか。
-                    For t2 = 1 To ScratchBeats_Susefor Step 1
+                    For t2 = 1 To ScratchBeats_Steps Step 1
                         TextBox1.Text &= Scratch_base
                     Next
                 ElseIf ScratchBeats >= 2 Then
                     '与えられたチャンネルの長さを2つ以上に分ける。
                     '1->2:00:00:00->4:02
-                    Nichadayo(0) = ScratchBeats * onboard
-                    Nichadayo(1) = Tateren_Beats
-                    ' Emits ScratchBeats * onboard cells and puts a note in every Tateren_Beats-th
+                    Scratch_Split(0) = ScratchBeats * Measure_Beats
+                    Scratch_Split(1) = Beat_Unit
+                    ' Emits ScratchBeats * Measure_Beats cells and puts a note in every Beat_Unit-th
                     ' one, so the spacing stays exact when the count per measure is not whole.
-                    ' Example: ScratchBeats 6, onboard 1 and Tateren_Beats 4 give six cells, with
+                    ' Example: ScratchBeats 6, Measure_Beats 1 and Beat_Unit 4 give six cells, with
                     ' notes in cells 1 and 5.
-                    For t2 = 1 To Nichadayo(0) Step 1
-                        If onboardnum = 1 Then
+                    For t2 = 1 To Scratch_Split(0) Step 1
+                        If Scratch_Phase = 1 Then
                             TextBox1.Text &= Scratch_base
                         Else
                             TextBox1.Text &= "00"
                         End If
-                        onboardnum = onboardnum + 1
-                        If onboardnum > Nichadayo(1) Then
-                            onboardnum = 1
+                        Scratch_Phase = Scratch_Phase + 1
+                        If Scratch_Phase > Scratch_Split(1) Then
+                            Scratch_Phase = 1
                         End If
                     Next
                 ElseIf ScratchBeats = 1 Then
@@ -473,13 +473,13 @@ Partial Public Class Form1
                 TextBox1.Text &= vbCrLf
             End If
 
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "18:" & Strnum(6) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "18:" & Strnum(6) & vbCrLf
             ' The second vbCrLf leaves a blank line between measures.
-            TextBox1.Text = TextBox1.Text & "#" & Scratch_basenum & "19:" & Strnum(7) & vbCrLf & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "19:" & Strnum(7) & vbCrLf & vbCrLf
 
             'BMSの小節番号を増加させて、Strnumを初期化。
-            Tateren_HitNum = Tateren_HitNum + 1
-            Scratch_basenum = String.Format("{0:000}", Tateren_HitNum)
+            Measure_Number = Measure_Number + 1
+            Measure_Text = String.Format("{0:000}", Measure_Number)
 
             ' Cleared after output so the next measure starts with empty lanes.
             For t4 = 1 To 7
