@@ -11,43 +11,43 @@ Partial Public Class Form1
         Ns(3) = N3
         Dim k As Integer
         Dim Ln As Integer
-        Dim Nyenumber As Decimal
+        Dim Step_Number As Decimal
         Dim N_high As Integer
         Dim Lastnote As Integer
         Dim i As Integer
-        Dim Fretnote As Integer
+        Dim Pick As Integer
         Dim LNs_count As Integer
 
-        Dim BPM As Integer = NumericUpDown1.Value
+        Dim Measure_Beats As Integer = NumericUpDown1.Value
         Dim BeatUnit As Integer
-        Dim BMS_Name As Integer
+        Dim Start_Measure As Integer
         Dim Measure As Integer
         BeatUnit = ComboBox1.Text
-        BMS_Name = NumericUpDown2.Value
+        Start_Measure = NumericUpDown2.Value
         Measure = NumericUpDown3.Value
 
-        Dim Speed As Integer
+        Dim Grid As Integer
 
         If RadioButton5.Checked = True Then
-            Speed = 4
+            Grid = 4
         ElseIf RadioButton6.Checked = True Then
-            Speed = 8
+            Grid = 8
         ElseIf RadioButton7.Checked = True Then
-            Speed = 12
+            Grid = 12
         ElseIf RadioButton8.Checked = True Then
-            Speed = 16
+            Grid = 16
         ElseIf RadioButton9.Checked = True Then
-            Speed = 24
+            Grid = 24
         ElseIf RadioButton10.Checked = True Then
-            Speed = 32
+            Grid = 32
         End If
 
-        Dim Scratch_clank As Decimal
+        Dim Scratch_Interval As Decimal
 
-        Dim BMS0 As Integer = BMS_Name
+        Dim BMS0 As Integer = Start_Measure
         ' Measure number, padded to at least three digits: 5 becomes "005". Past 999 it gets four
         ' digits.
-        Dim BMS_No As String = String.Format("{0:000}", BMS_Name)
+        Dim BMS_No As String = String.Format("{0:000}", Start_Measure)
         Dim BMS_Array(7) As String
         For i = 1 To 7
             BMS_Array(i) = ""
@@ -64,37 +64,37 @@ Partial Public Class Form1
         If CheckBox4.Checked = True Then
             Select Case ComboBox2.Text
                 Case Is = "8小節"
-                    Scratch_clank = 125 / 1000
+                    Scratch_Interval = 0.125
                 Case Is = "4小節"
-                    Scratch_clank = 25 / 100
+                    Scratch_Interval = 0.25
                 Case Is = "2小節"
-                    Scratch_clank = 5 / 10
+                    Scratch_Interval = 0.5
                 Case Is = "1小節"
-                    Scratch_clank = 1
+                    Scratch_Interval = 1
                 Case Is = "2分"
-                    Scratch_clank = 2
+                    Scratch_Interval = 2
                 Case Is = "3分"
-                    Scratch_clank = 3
+                    Scratch_Interval = 3
                 Case Is = "4分"
-                    Scratch_clank = 4
+                    Scratch_Interval = 4
                 Case Is = "6分"
-                    Scratch_clank = 6
+                    Scratch_Interval = 6
                 Case Is = "8分"
-                    Scratch_clank = 8
+                    Scratch_Interval = 8
                 Case Is = "12分"
-                    Scratch_clank = 12
+                    Scratch_Interval = 12
                 Case Is = "16分"
-                    Scratch_clank = 16
+                    Scratch_Interval = 16
                 Case Is = "24分"
-                    Scratch_clank = 24
+                    Scratch_Interval = 24
                 Case Is = "32分"
-                    Scratch_clank = 32
+                    Scratch_Interval = 32
                 Case Else
                     MsgBox("スクラッチの間隔を選んでください。")
                     Exit Sub
             End Select
         Else
-            Scratch_clank = 0
+            Scratch_Interval = 0
         End If
 
         Scc_Interval = 1
@@ -105,22 +105,22 @@ Partial Public Class Form1
 
         ' Seeds Rnd from the system timer so each run gives a different pattern.
         Randomize()
-        ' Steps per measure, floored. Example: Speed 16, BPM 3, BeatUnit 4 gives 12 steps, so each
-        ' lane line gets 12 two-character pairs. If no speed button is checked, Speed stays 0 and
-        ' every lane line is empty.
-        Ln = Int(Speed * BPM / BeatUnit)
-        Nyenumber = 1
-        Dim Reset(6) As Integer
-        Reset(0) = 0
-        Reset(1) = 0
-        Reset(2) = 0
-        Reset(3) = 0
-        Reset(4) = 0
-        Reset(5) = 0
-        Reset(6) = 0
+        ' Steps per measure, floored. Example: Grid 16, Measure_Beats 3, BeatUnit 4 gives 12 steps,
+        ' so each lane line gets 12 two-character pairs. If no grid button is checked, Grid stays 0
+        ' and every lane line is empty.
+        Ln = Int(Grid * Measure_Beats / BeatUnit)
+        Step_Number = 1
+        Dim First_Lanes(6) As Integer
+        First_Lanes(0) = 0
+        First_Lanes(1) = 0
+        First_Lanes(2) = 0
+        First_Lanes(3) = 0
+        First_Lanes(4) = 0
+        First_Lanes(5) = 0
+        First_Lanes(6) = 0
         Dim LNs_no() As Integer
         ReDim LNs_no(5)
-        Fretnote = 0
+        Pick = 0
         Dim LNs(1, 3) As Integer
         Dim LNs_return(5) As Integer
         Dim LNs_off() As Integer
@@ -131,15 +131,15 @@ Partial Public Class Form1
         LNs(0, 3) = 0
         For k = 1 To Measure
             For i = 1 To Ln
-                ' Nyenumber carries on across measures and is never reset, so chord sizes cycle
+                ' Step_Number carries on across measures and is never reset, so chord sizes cycle
                 ' N1, N2, N3 through the whole output. Only the very first step, when it has
                 ' notes, takes the Lastnote = 0 path.
-                If Nyenumber <> 1 OrElse N1 = 0 Then
-                    If Nyenumber Mod 3 = 1 Then
+                If Step_Number <> 1 OrElse N1 = 0 Then
+                    If Step_Number Mod 3 = 1 Then
                         Lastnote = 1
-                    ElseIf Nyenumber Mod 3 = 2 Then
+                    ElseIf Step_Number Mod 3 = 2 Then
                         Lastnote = 2
-                    ElseIf Nyenumber Mod 3 = 0 Then
+                    ElseIf Step_Number Mod 3 = 0 Then
                         Lastnote = 3
                     End If
                 Else
@@ -154,8 +154,8 @@ Partial Public Class Form1
                         LNs(1, 0) = C(N_high, Ns(Lastnote), LNs(0, Lastnote))
                     End If
                     ' Int(Rnd() * n + 1) gives a whole number from 1 to n.
-                    Fretnote = Int(Rnd() * LNs(1, 0) + 1)
-                    Ret(N_high, Ns(Lastnote), Fretnote, LNs_return(0), LNs_return(1), LNs_return(2), LNs_return(3), LNs_return(4), LNs_return(5))
+                    Pick = Int(Rnd() * LNs(1, 0) + 1)
+                    Ret(N_high, Ns(Lastnote), Pick, LNs_return(0), LNs_return(1), LNs_return(2), LNs_return(3), LNs_return(4), LNs_return(5))
                     Dim LNs_high As Integer = 1
                     Dim LN_Searcher As Integer = 0
                     Dim j As Integer
@@ -216,54 +216,54 @@ Partial Public Class Form1
                     Next
                 ElseIf Lastnote = 0 Then
                     ' The first step has no previous chord, so it picks lanes from fixed tables.
-                    ' Each lane written is stored in Reset(1) onward, and unused slots stay 0,
+                    ' Each lane written is stored in First_Lanes(1) onward, and unused slots stay 0,
                     ' which matches no lane.
                     If N1 = 1 Then
-                        Fretnote = Int(Rnd() * 7 + 1)
+                        Pick = Int(Rnd() * 7 + 1)
                         If X_State = 0 Then
-                            BMS_Array(Fretnote) = BMS_Array(Fretnote) & X0
+                            BMS_Array(Pick) = BMS_Array(Pick) & X0
                         ElseIf X_State = 1 Then
-                            BMS_Array(Fretnote) = BMS_Array(Fretnote) & X1(1, 0)
+                            BMS_Array(Pick) = BMS_Array(Pick) & X1(1, 0)
                         ElseIf X_State = 2 Then
-                            BMS_Array(Fretnote) = BMS_Array(Fretnote) & Module1.X2(Fretnote)
+                            BMS_Array(Pick) = BMS_Array(Pick) & Module1.X2(Pick)
                         End If
                         Dim j As Integer
-                        Reset(1) = Fretnote
+                        First_Lanes(1) = Pick
                         For j = 1 To 7
-                            If Fretnote <> j Then
+                            If Pick <> j Then
                                 BMS_Array(j) = BMS_Array(j) & "00"
                             End If
                         Next
                     ElseIf N1 = 6 Then
                         ' Six notes are written as the complement of one random empty lane.
                         Dim j As Integer
-                        Fretnote = Int(Rnd() * 7 + 1)
-                        BMS_Array(Fretnote) = BMS_Array(Fretnote) & "00"
+                        Pick = Int(Rnd() * 7 + 1)
+                        BMS_Array(Pick) = BMS_Array(Pick) & "00"
                         If X_State = 0 Then
                             For j = 1 To 7
-                                If Fretnote <> j Then
+                                If Pick <> j Then
                                     BMS_Array(j) = BMS_Array(j) & X0
                                 End If
                             Next
                         ElseIf X_State = 1 Then
                             Dim X_Scanner As Integer = 0
                             For j = 1 To 7
-                                If Fretnote <> j Then
+                                If Pick <> j Then
                                     BMS_Array(j) = BMS_Array(j) & X1(1, X_Scanner)
                                     X_Scanner = X_Scanner + 1
                                 End If
                             Next
                         ElseIf X_State = 2 Then
                             For j = 1 To 7
-                                If Fretnote <> j Then
+                                If Pick <> j Then
                                     BMS_Array(j) = BMS_Array(j) & Module1.X2(j)
                                 End If
                             Next
                         End If
                         Dim F_Scanner As Integer = 1
                         For j = 1 To 7
-                            If Fretnote <> j Then
-                                Reset(F_Scanner) = j
+                            If Pick <> j Then
+                                First_Lanes(F_Scanner) = j
                                 F_Scanner = F_Scanner + 1
                             End If
                         Next
@@ -272,21 +272,21 @@ Partial Public Class Form1
                         ' (6 pairs start at lane 1, 5 at lane 2, down to 1 at lane 6) and the
                         ' Select Case fixes the higher one, so each pair is equally likely. For N1
                         ' = 5 the pair marks the two empty lanes.
-                        Fretnote = Int(Rnd() * 21 + 1)
-                        If 1 <= Fretnote AndAlso Fretnote <= 6 Then
+                        Pick = Int(Rnd() * 21 + 1)
+                        If 1 <= Pick AndAlso Pick <= 6 Then
                             LNs_no(0) = 1
-                        ElseIf 7 <= Fretnote AndAlso Fretnote <= 11 Then
+                        ElseIf 7 <= Pick AndAlso Pick <= 11 Then
                             LNs_no(0) = 2
-                        ElseIf 12 <= Fretnote AndAlso Fretnote <= 15 Then
+                        ElseIf 12 <= Pick AndAlso Pick <= 15 Then
                             LNs_no(0) = 3
-                        ElseIf 16 <= Fretnote AndAlso Fretnote <= 18 Then
+                        ElseIf 16 <= Pick AndAlso Pick <= 18 Then
                             LNs_no(0) = 4
-                        ElseIf 19 = Fretnote OrElse Fretnote <= 20 Then
+                        ElseIf 19 = Pick OrElse Pick <= 20 Then
                             LNs_no(0) = 5
-                        ElseIf Fretnote = 21 Then
+                        ElseIf Pick = 21 Then
                             LNs_no(0) = 6
                         End If
-                        Select Case Fretnote
+                        Select Case Pick
                             Case 1
                                 LNs_no(1) = 2
                             Case 2, 7
@@ -307,7 +307,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j Then
                                         BMS_Array(j) = BMS_Array(j) & X0
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -317,7 +317,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j Then
                                         BMS_Array(j) = BMS_Array(j) & X1(1, (F_Scanner - 1))
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -327,7 +327,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j Then
                                         BMS_Array(j) = BMS_Array(j) & Module1.X2(j)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -341,7 +341,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & X0
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -351,7 +351,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & X1(1, F_Scanner - 1)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -361,7 +361,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & Module1.X2(j)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -371,20 +371,20 @@ Partial Public Class Form1
                         ' 35 is the number of lane triples out of 7. The ranges fix the lowest
                         ' lane and the two Select Case blocks fix the middle and highest. N1 = 4
                         ' writes the four lanes outside the triple.
-                        Fretnote = Int(Rnd() * 35 + 1)
+                        Pick = Int(Rnd() * 35 + 1)
                         Dim j As Integer
-                        If 1 <= Fretnote AndAlso Fretnote <= 15 Then
+                        If 1 <= Pick AndAlso Pick <= 15 Then
                             LNs_no(0) = 1
-                        ElseIf 16 <= Fretnote AndAlso Fretnote <= 25 Then
+                        ElseIf 16 <= Pick AndAlso Pick <= 25 Then
                             LNs_no(0) = 2
-                        ElseIf 26 <= Fretnote AndAlso Fretnote <= 31 Then
+                        ElseIf 26 <= Pick AndAlso Pick <= 31 Then
                             LNs_no(0) = 3
-                        ElseIf 32 <= Fretnote AndAlso Fretnote <= 34 Then
+                        ElseIf 32 <= Pick AndAlso Pick <= 34 Then
                             LNs_no(0) = 4
-                        ElseIf Fretnote = 35 Then
+                        ElseIf Pick = 35 Then
                             LNs_no(0) = 5
                         End If
-                        Select Case Fretnote
+                        Select Case Pick
                             Case 1, 2, 3, 4, 5
                                 LNs_no(1) = 2
                             Case 6, 7, 8, 9, 16, 17, 18, 19
@@ -396,7 +396,7 @@ Partial Public Class Form1
                             Case 15, 25, 31, 34, 35
                                 LNs_no(1) = 6
                         End Select
-                        Select Case Fretnote
+                        Select Case Pick
                             Case 1
                                 LNs_no(2) = 3
                             Case 2, 6, 16
@@ -414,7 +414,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j OrElse LNs_no(2) = j Then
                                         BMS_Array(j) = BMS_Array(j) & X0
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -424,7 +424,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j OrElse LNs_no(2) = j Then
                                         BMS_Array(j) = BMS_Array(j) & X1(1, (F_Scanner - 1))
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -434,7 +434,7 @@ Partial Public Class Form1
                                 For j = 1 To 7
                                     If LNs_no(0) = j OrElse LNs_no(1) = j OrElse LNs_no(2) = j Then
                                         BMS_Array(j) = BMS_Array(j) & Module1.X2(j)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & "00"
@@ -448,7 +448,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & X0
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -458,7 +458,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & X1(1, F_Scanner - 1)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -468,7 +468,7 @@ Partial Public Class Form1
                                         BMS_Array(j) = BMS_Array(j) & "00"
                                     Else
                                         BMS_Array(j) = BMS_Array(j) & Module1.X2(j)
-                                        Reset(F_Scanner) = j
+                                        First_Lanes(F_Scanner) = j
                                         F_Scanner = F_Scanner + 1
                                     End If
                                 Next
@@ -476,14 +476,14 @@ Partial Public Class Form1
                         End If
                     End If
                     ' Hands the first step's lanes to the next step's exclusion scan.
-                    LNs_no(0) = Reset(1)
-                    LNs_no(1) = Reset(2)
-                    LNs_no(2) = Reset(3)
-                    LNs_no(3) = Reset(4)
-                    LNs_no(4) = Reset(5)
-                    LNs_no(5) = Reset(6)
+                    LNs_no(0) = First_Lanes(1)
+                    LNs_no(1) = First_Lanes(2)
+                    LNs_no(2) = First_Lanes(3)
+                    LNs_no(3) = First_Lanes(4)
+                    LNs_no(4) = First_Lanes(5)
+                    LNs_no(5) = First_Lanes(6)
                 End If
-                Nyenumber = Nyenumber + 1
+                Step_Number = Step_Number + 1
             Next i
             ' Lanes 1 to 5 go to channels 11 to 15, lanes 6 and 7 to 18 and 19, and channel 16
             ' carries the scratch. Text is appended, so earlier output in TextBox1 stays.
@@ -495,43 +495,43 @@ Partial Public Class Form1
             TextBox1.Text = TextBox1.Text & "#" & BMS_No & "15:" & BMS_Array(5) & vbCrLf
             If CheckBox4.Checked = True Then
                 TextBox1.Text = TextBox1.Text & "#" & BMS_No & "16:"
-                Dim See As Decimal() = New Decimal(1) {}
-                Dim ToTalIntervalNum As Decimal = (Scratch_clank * BPM) / BeatUnit
-                ' When Scratch_clank * BPM / BeatUnit is whole, every pair is a hit. Example: "8分"
-                ' with BPM 4 and BeatUnit 4 gives 8 hits.
-                If Scratch_clank >= 2 AndAlso (ToTalIntervalNum Mod 1) = 0 Then
+                Dim Scratch_Split As Decimal() = New Decimal(1) {}
+                Dim ToTalIntervalNum As Decimal = (Scratch_Interval * Measure_Beats) / BeatUnit
+                ' When Scratch_Interval * Measure_Beats / BeatUnit is whole, every pair is a hit.
+                ' Example: "8分" with Measure_Beats 4 and BeatUnit 4 gives 8 hits.
+                If Scratch_Interval >= 2 AndAlso (ToTalIntervalNum Mod 1) = 0 Then
                     For Scc_Count As Decimal = 1 To ToTalIntervalNum
                         TextBox1.Text = TextBox1.Text & X2
                     Next
-                ElseIf Scratch_clank >= 2 Then
-                    See(0) = Scratch_clank * BPM
-                    See(1) = BeatUnit
-                    For Scc_Count As Decimal = 1 To See(0)
+                ElseIf Scratch_Interval >= 2 Then
+                    Scratch_Split(0) = Scratch_Interval * Measure_Beats
+                    Scratch_Split(1) = BeatUnit
+                    For Scc_Count As Decimal = 1 To Scratch_Split(0)
                         If Scc_Interval = 1 Then
                             TextBox1.Text = TextBox1.Text & X2
                         Else
                             TextBox1.Text = TextBox1.Text & "00"
                         End If
                         Scc_Interval = Scc_Interval + 1
-                        If Scc_Interval > See(1) Then
+                        If Scc_Interval > Scratch_Split(1) Then
                             Scc_Interval = 1
                         End If
                     Next
-                ElseIf Scratch_clank = 1 Then
+                ElseIf Scratch_Interval = 1 Then
                     TextBox1.Text = TextBox1.Text & X2
-                ElseIf Scratch_clank = 1 / 2 Then
+                ElseIf Scratch_Interval = 1 / 2 Then
                     If k Mod 2 = 1 Then
                         TextBox1.Text = TextBox1.Text & X2
                     Else
                         TextBox1.Text = TextBox1.Text & "00"
                     End If
-                ElseIf Scratch_clank = 1 / 4 Then
+                ElseIf Scratch_Interval = 1 / 4 Then
                     If k Mod 4 = 1 Then
                         TextBox1.Text = TextBox1.Text & X2
                     Else
                         TextBox1.Text = TextBox1.Text & "00"
                     End If
-                ElseIf Scratch_clank = 1 / 8 Then
+                ElseIf Scratch_Interval = 1 / 8 Then
                     If k Mod 8 = 1 Then
                         TextBox1.Text = TextBox1.Text & X2
                     Else
