@@ -3,25 +3,25 @@ Partial Public Class Form1
 
     '3拍ずらし生成
     Public Sub Beats_3_Tateren(ByVal N1 As Integer, ByVal N2 As Integer, ByVal N3 As Integer)
-        Dim NNNT(2) As Integer
-        NNNT(0) = N1
-        NNNT(1) = N2
-        NNNT(2) = N3
-        Dim KKK As Integer
-        Dim iKKK As Integer
-        Dim CCC As Decimal
-        Dim CCCC As Decimal
-        Dim KKKK As Integer
-        Dim TTTT As String
+        Dim Step_Notes(2) As Integer
+        Step_Notes(0) = N1
+        Step_Notes(1) = N2
+        Step_Notes(2) = N3
+        Dim Grid As Integer
+        Dim Step_Count As Integer
+        Dim Scratch_Rate As Decimal
+        Dim Step_Index As Decimal
+        Dim Scratch_Phase As Integer
+        Dim Scratch_Note As String
         Dim TK As Integer
-        Dim TTTT2 As String
-        Dim scr_check As Integer
-        Dim bpm As Integer = NumericUpDown1.Value
+        Dim Key_Note As String
+        Dim Measure_Number As Integer
+        Dim Measure_Beats As Integer = NumericUpDown1.Value
         ' The text must convert to an Integer, or this assignment throws.
-        Dim bunzi As Integer = ComboBox1.Text '13行目変更0817 COMBO
-        Dim nexttime As Integer = NumericUpDown2.Value
-        Dim total_time As Integer
-        total_time = NumericUpDown3.Value
+        Dim Beat_Unit As Integer = ComboBox1.Text '13行目変更0817 COMBO
+        Dim Start_Measure As Integer = NumericUpDown2.Value
+        Dim Measure_Count As Integer
+        Measure_Count = NumericUpDown3.Value
         Dim add_result() As String
         Dim NK As Integer
         Dim NG As Integer
@@ -30,113 +30,114 @@ Partial Public Class Form1
         Dim NS As Integer
         Dim r As Integer
         Dim v As Integer
-        Dim TSS As String
+        Dim Measure_Text As String
         Dim RC() As Integer
         If RadioButton5.Checked = True Then
-            KKK = 4
+            Grid = 4
         ElseIf RadioButton6.Checked = True Then
-            KKK = 8
+            Grid = 8
         ElseIf RadioButton7.Checked = True Then
-            KKK = 12
+            Grid = 12
         ElseIf RadioButton8.Checked = True Then
-            KKK = 16
+            Grid = 16
         ElseIf RadioButton9.Checked = True Then
-            KKK = 24
+            Grid = 24
         ElseIf RadioButton10.Checked = True Then
-            KKK = 32
+            Grid = 32
         End If
-        scr_check = nexttime
+        Measure_Number = Start_Measure
         ' The measure number is zero-padded to three digits; from 1000 on it prints four.
-        TSS = String.Format("{0:000}", nexttime)
+        Measure_Text = String.Format("{0:000}", Start_Measure)
         ReDim add_result(7)
         ' Index 0 is unused, and lanes 1 to 7 match keys 1 to 7.
         For TK = 1 To 7
             add_result(TK) = ""
         Next
-        TTTT2 = X0
-        TTTT2 = TTTT2.PadLeft(2, "0")
+        Key_Note = X0
+        Key_Note = Key_Note.PadLeft(2, "0")
         If CheckBox4.Checked = True Then
             Dim ComboBoxText As String = ComboBox2.Text
-            ' CCC is the scratch rate. The 小節 entries give one note every 8, 4, 2 or 1 measures,
-            ' and the 分 entries give notes per measure before scaling by bpm/bunzi, e.g. 12分 gives
-            ' 12. Any other text stops here before anything is written.
+            ' The 小節 entries give one scratch note every 8, 4, 2 or 1 measures, and the 分 entries
+            ' give notes per measure before scaling by Measure_Beats/Beat_Unit, e.g. 12分 gives 12.
+            ' Any other text stops here before anything is written.
             If ComboBoxText = "8小節" Then
-                CCC = 0.125D
+                Scratch_Rate = 0.125D
             ElseIf ComboBoxText = "4小節" Then
-                CCC = 0.25D
+                Scratch_Rate = 0.25D
             ElseIf ComboBoxText = "2小節" Then
-                CCC = 0.5D
+                Scratch_Rate = 0.5D
             ElseIf ComboBoxText = "1小節" Then
-                CCC = 1D
+                Scratch_Rate = 1D
             ElseIf ComboBoxText = "2分" Then
-                CCC = 1 * 4D / 2D
+                Scratch_Rate = 1 * 4D / 2D
             ElseIf ComboBoxText = "3分" Then
-                CCC = 3 * 4D / 4D
+                Scratch_Rate = 3 * 4D / 4D
             ElseIf ComboBoxText = "4分" Then
-                CCC = 1 * 4D / 1D
+                Scratch_Rate = 1 * 4D / 1D
             ElseIf ComboBoxText = "6分" Then
-                CCC = 3 * 4D / 2D
+                Scratch_Rate = 3 * 4D / 2D
             ElseIf ComboBoxText = "8分" Then
-                CCC = 2 * 4D / 1D
+                Scratch_Rate = 2 * 4D / 1D
             ElseIf ComboBoxText = "12分" Then
-                CCC = 3 * 4D / 1D
+                Scratch_Rate = 3 * 4D / 1D
             ElseIf ComboBoxText = "16分" Then
-                CCC = 4 * 4D / 1D
+                Scratch_Rate = 4 * 4D / 1D
             ElseIf ComboBoxText = "24分" Then
-                CCC = 6 * 4D / 1D
+                Scratch_Rate = 6 * 4D / 1D
             ElseIf ComboBoxText = "32分" Then
-                CCC = 8 * 4D / 1D
+                Scratch_Rate = 8 * 4D / 1D
             Else
                 MsgBox("スクラッチの間隔を選んでください。")
                 Exit Sub
             End If
         Else
-            CCC = 0
+            Scratch_Rate = 0
         End If
-        KKKK = 1
-        TTTT = TextBox3.Text
-        TTTT = TTTT.PadLeft(2, "0")
+        Scratch_Phase = 1
+        Scratch_Note = TextBox3.Text
+        Scratch_Note = Scratch_Note.PadLeft(2, "0")
         ' Seeds Rnd from the system timer, so each run gives a different pattern.
         Randomize()
-        ' Steps per measure are KKK scaled by bpm/bunzi and truncated, e.g. KKK 16, bpm 3, bunzi 4
-        ' gives 12, and KKK 12, bpm 5, bunzi 8 gives Int(7.5) = 7. If none of the six radio
-        ' buttons is checked, KKK stays 0 and no steps are generated.
-        iKKK = Int(KKK * bpm / bunzi)
-        CCCC = 0
+        ' Steps per measure are Grid scaled by Measure_Beats/Beat_Unit and truncated, e.g. Grid 16,
+        ' Measure_Beats 3, Beat_Unit 4 gives 12, and Grid 12, Measure_Beats 5, Beat_Unit 8 gives
+        ' Int(7.5) = 7. If none of the six radio buttons is checked, Grid stays 0 and no steps are
+        ' generated.
+        Step_Count = Int(Grid * Measure_Beats / Beat_Unit)
+        Step_Index = 0
         NK = 0
         ReDim RC(2)
-        For n = 1 To total_time
-            For r = 1 To iKKK
-                ' CCCC counts steps over the whole run and is never reset per measure, so the
+        For n = 1 To Measure_Count
+            For r = 1 To Step_Count
+                ' Step_Index counts steps over the whole run and is never reset per measure, so the
                 ' three-step pattern runs on across bar lines. With 16 steps per measure, the
                 ' second measure starts at pattern position 16 Mod 3 = 1.
-                NS = CCCC Mod 3
-                If NNNT(NS) = 1 Then
+                NS = Step_Index Mod 3
+                If Step_Notes(NS) = 1 Then
                     NK = CInt(Int(Rnd() * 7 + 1))
-                    ' X_State 0 puts TTTT2 on the note, 1 takes X1(1, 0) because only one key is
+                    ' X_State 0 puts Key_Note on the note, 1 takes X1(1, 0) because only one key is
                     ' lit, and 2 takes X2 at the key's own index.
                     If X_State = 0 Then
-                        add_result(NK) = add_result(NK) & TTTT2
+                        add_result(NK) = add_result(NK) & Key_Note
                     ElseIf X_State = 1 Then
                         add_result(NK) = add_result(NK) & X1(1, 0)
                     ElseIf X_State = 2 Then
                         add_result(NK) = add_result(NK) & X2(NK)
                     End If
                     ' Each step appends exactly one cell to every one of the seven lanes, with
-                    ' "00" for an unlit key, so all lanes of a measure hold iKKK cells.
+                    ' "00" for an unlit key, so all lanes of a measure hold Step_Count cells.
                     For v = 1 To 7
                         If NK <> v Then
                             add_result(v) = add_result(v) & "00"
                         End If
                     Next
-                ElseIf NNNT(NS) = 6 Then
+                ElseIf Step_Notes(NS) = 6 Then
                     ' Code 6 leaves one random key empty and puts notes on the other six.
                     NK = CInt(Int(Rnd() * 7 + 1))
                     add_result(NK) = add_result(NK) & "00"
                     If X_State = 0 Then
                         For v = 1 To 7
                             If NK <> v Then
-                                add_result(v) = add_result(v) & TTTT2
+                                add_result(v) = add_result(v) & Key_Note
                             End If
                         Next
                     ElseIf X_State = 1 Then
@@ -157,7 +158,7 @@ Partial Public Class Form1
                             End If
                         Next
                     End If
-                ElseIf NNNT(NS) = 2 OrElse NNNT(NS) = 5 Then
+                ElseIf Step_Notes(NS) = 2 OrElse Step_Notes(NS) = 5 Then
                     ' NK 1 to 21 stands for each of the 21 pairs of seven keys exactly once, so
                     ' every pair is equally likely. RC(0) is the lower key and RC(1) the higher,
                     ' e.g. NK 1 gives keys 1 and 2, and NK 21 gives keys 6 and 7. Code 2 lights
@@ -190,11 +191,11 @@ Partial Public Class Form1
                         Case 6, 11, 15, 18, 20, 21
                             RC(1) = 7
                     End Select
-                    If NNNT(NS) = 2 Then
+                    If Step_Notes(NS) = 2 Then
                         If X_State = 0 Then
                             For v = 1 To 7
                                 If RC(0) = v OrElse RC(1) = v Then
-                                    add_result(v) = add_result(v) & TTTT2
+                                    add_result(v) = add_result(v) & Key_Note
                                 Else
                                     add_result(v) = add_result(v) & "00"
                                 End If
@@ -218,13 +219,13 @@ Partial Public Class Form1
                                 End If
                             Next
                         End If
-                    ElseIf NNNT(NS) = 5 Then
+                    ElseIf Step_Notes(NS) = 5 Then
                         If X_State = 0 Then
                             For v = 1 To 7
                                 If RC(0) = v OrElse RC(1) = v Then
                                     add_result(v) = add_result(v) & "00"
                                 Else
-                                    add_result(v) = add_result(v) & TTTT2
+                                    add_result(v) = add_result(v) & Key_Note
                                 End If
                             Next
                         ElseIf X_State = 1 Then
@@ -247,7 +248,7 @@ Partial Public Class Form1
                             Next
                         End If
                     End If
-                ElseIf NNNT(NS) = 3 OrElse NNNT(NS) = 4 Then
+                ElseIf Step_Notes(NS) = 3 OrElse Step_Notes(NS) = 4 Then
 
                     ' NK 1 to 35 stands for each of the 35 three-key sets once, with RC(0) < RC(1)
                     ' < RC(2). NK 1 gives keys 1, 2, 3 and NK 35 gives keys 5, 6, 7. Code 3 lights
@@ -288,11 +289,11 @@ Partial Public Class Form1
                         Case 5, 9, 12, 14, 15, 19, 22, 24, 25, 28, 30, 31, 33, 34, 35
                             RC(2) = 7
                     End Select
-                    If NNNT(NS) = 3 Then
+                    If Step_Notes(NS) = 3 Then
                         If X_State = 0 Then
                             For v = 1 To 7
                                 If RC(0) = v OrElse RC(1) = v OrElse RC(2) = v Then
-                                    add_result(v) = add_result(v) & TTTT2
+                                    add_result(v) = add_result(v) & Key_Note
                                 Else
                                     add_result(v) = add_result(v) & "00"
                                 End If
@@ -316,13 +317,13 @@ Partial Public Class Form1
                                 End If
                             Next
                         End If
-                    ElseIf NNNT(NS) = 4 Then
+                    ElseIf Step_Notes(NS) = 4 Then
                         If X_State = 0 Then
                             For v = 1 To 7
                                 If RC(0) = v OrElse RC(1) = v OrElse RC(2) = v Then
                                     add_result(v) = add_result(v) & "00"
                                 Else
-                                    add_result(v) = add_result(v) & TTTT2
+                                    add_result(v) = add_result(v) & Key_Note
                                 End If
                             Next
                         ElseIf X_State = 1 Then
@@ -348,78 +349,78 @@ Partial Public Class Form1
                 End If
 
 
-                CCCC = CCCC + 1
+                Step_Index = Step_Index + 1
             Next
             ' Keys 1 to 5 go to channels 11 to 15 and keys 6 and 7 to 18 and 19. Channel 16
             ' between them carries the scratch line. Output is appended to whatever TextBox1
             ' already holds.
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "11:" & add_result(1) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "12:" & add_result(2) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "13:" & add_result(3) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "14:" & add_result(4) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "15:" & add_result(5) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "11:" & add_result(1) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "12:" & add_result(2) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "13:" & add_result(3) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "14:" & add_result(4) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "15:" & add_result(5) & vbCrLf
             If CheckBox4.Checked = True Then
-                TextBox1.Text = TextBox1.Text & "#" & TSS & "16:"
-                Dim jjj As Decimal
-                Dim ccc2 As Decimal()
-                ReDim ccc2(1)
-                jjj = CCC * bpm / bunzi
-                ' A whole-number count fills the scratch line with notes only, e.g. CCC 16, bpm 4,
-                ' bunzi 4 gives 16 notes. Otherwise the line gets CCC * bpm cells with a note on
-                ' every bunzi-th cell.
-                If CCC >= 2 AndAlso jjj Mod 1 = 0 Then
-                    For t = 1 To jjj
-                        TextBox1.Text = TextBox1.Text & TTTT
+                TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "16:"
+                Dim Scratch_Total As Decimal
+                Dim Scratch_Split As Decimal()
+                ReDim Scratch_Split(1)
+                Scratch_Total = Scratch_Rate * Measure_Beats / Beat_Unit
+                ' A whole-number count fills the scratch line with notes only, e.g. Scratch_Rate 16,
+                ' Measure_Beats 4, Beat_Unit 4 gives 16 notes. Otherwise the line gets Scratch_Rate
+                ' * Measure_Beats cells with a note on every Beat_Unit-th cell.
+                If Scratch_Rate >= 2 AndAlso Scratch_Total Mod 1 = 0 Then
+                    For t = 1 To Scratch_Total
+                        TextBox1.Text = TextBox1.Text & Scratch_Note
                     Next
-                ElseIf CCC >= 2 Then
-                    ccc2(0) = CCC * bpm
-                    ccc2(1) = bunzi
-                    For t = 1 To ccc2(0)
-                        ' KKKK is set once before the measure loop and keeps its value between
-                        ' measures, so the every-bunzi-th spacing runs on across bar lines.
-                        ' Example: CCC 3, bpm 7, bunzi 8 writes 21 cells with notes at cells 1, 9
-                        ' and 17, and leaves KKKK at 6, so the next measure's first note falls on
-                        ' its 4th cell.
-                        If KKKK = 1 Then
-                            TextBox1.Text = TextBox1.Text & TTTT
+                ElseIf Scratch_Rate >= 2 Then
+                    Scratch_Split(0) = Scratch_Rate * Measure_Beats
+                    Scratch_Split(1) = Beat_Unit
+                    For t = 1 To Scratch_Split(0)
+                        ' Scratch_Phase is set once before the measure loop and keeps its value
+                        ' between measures, so the every-Beat_Unit-th spacing runs on across bar
+                        ' lines. Example: Scratch_Rate 3, Measure_Beats 7, Beat_Unit 8 writes 21
+                        ' cells with notes at cells 1, 9 and 17, and leaves Scratch_Phase at 6, so
+                        ' the next measure's first note falls on its 4th cell.
+                        If Scratch_Phase = 1 Then
+                            TextBox1.Text = TextBox1.Text & Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text & "00"
                         End If
-                        KKKK = KKKK + 1
-                        If KKKK > ccc2(1) Then
-                            KKKK = 1
+                        Scratch_Phase = Scratch_Phase + 1
+                        If Scratch_Phase > Scratch_Split(1) Then
+                            Scratch_Phase = 1
                         End If
                     Next
-                ElseIf CCC = 1 Then
-                    TextBox1.Text = TextBox1.Text & TTTT
-                ElseIf CCC = 0.5 Then
+                ElseIf Scratch_Rate = 1 Then
+                    TextBox1.Text = TextBox1.Text & Scratch_Note
+                ElseIf Scratch_Rate = 0.5 Then
                     ' n counts generated measures from 1, so the first one always gets a scratch
-                    ' note and the period counts from there, not from measure number nexttime.
+                    ' note and the period counts from there, not from measure number Start_Measure.
                     If n Mod 2 = 1 Then
-                        TextBox1.Text = TextBox1.Text & TTTT
+                        TextBox1.Text = TextBox1.Text & Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text & "00"
                     End If
-                ElseIf CCC = 0.25 Then
+                ElseIf Scratch_Rate = 0.25 Then
                     If n Mod 4 = 1 Then
-                        TextBox1.Text = TextBox1.Text & TTTT
+                        TextBox1.Text = TextBox1.Text & Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text & "00"
                     End If
-                ElseIf CCC = 0.125 Then
+                ElseIf Scratch_Rate = 0.125 Then
                     If n Mod 8 = 1 Then
-                        TextBox1.Text = TextBox1.Text & TTTT
+                        TextBox1.Text = TextBox1.Text & Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text & "00"
                     End If
                 End If
                 TextBox1.Text = TextBox1.Text & vbCrLf
             End If
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "18:" & add_result(6) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & TSS & "19:" & add_result(7) & vbCrLf & vbCrLf
-            ' Measure numbers run on from nexttime, one per generated measure.
-            scr_check = scr_check + 1
-            TSS = String.Format("{0:000}", scr_check)
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "18:" & add_result(6) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "19:" & add_result(7) & vbCrLf & vbCrLf
+            ' Measure numbers run on from Start_Measure, one per generated measure.
+            Measure_Number = Measure_Number + 1
+            Measure_Text = String.Format("{0:000}", Measure_Number)
             ' Lanes are cleared so the next measure starts with empty lines.
             For TK = 1 To 7
                 add_result(TK) = ""
