@@ -17,60 +17,60 @@ Partial Public Class Form1
     Friend WithEvents TextBox3 As System.Windows.Forms.TextBox
 
     ''' <summary>
-    ''' Appends Vol2 measures of chart lines to TextBox1, numbered from Vol1. N1 sets how many
-    ''' key notes fall on each step: 1, 2 or 3.
+    ''' Appends Measure_Count measures of chart lines to TextBox1, numbered from Start_Measure. N1
+    ''' sets how many key notes fall on each step: 1, 2 or 3.
     ''' </summary>
     Sub Beats_1(ByVal N1 As Integer)
-        Dim Vol, Vol1, Vol2 As Integer
+        Dim Measure_Beats, Start_Measure, Measure_Count As Integer
 
-        Dim s2, Last1, Mes, lay, lay2, lay3, lay4, lay5, MCthan As Integer
+        Dim Beat_Unit, Last1, Mes, lay, lay2, lay3, lay4, lay5, Grid As Integer
 
         ' Output(1) to Output(7) are the key lanes; index 0 is never used.
         Dim Output(7) As String, Beats As Integer
 
         'Temporary  変数に格納
-        Vol = NumericUpDown1.Value
+        Measure_Beats = NumericUpDown1.Value
         ' The text must convert to a nonzero number because it divides both the step count and
         ' the scratch count.
-        s2 = ComboBox1.Text
+        Beat_Unit = ComboBox1.Text
 
         '小節の長さ
-        Vol1 = NumericUpDown2.Value
+        Start_Measure = NumericUpDown2.Value
         'かき鳴らしの長さ
-        Vol2 = NumericUpDown3.Value
+        Measure_Count = NumericUpDown3.Value
 
-        ' If no grid button is checked, MCthan stays 0, Last1 becomes 0 and every lane line is
+        ' If no grid button is checked, Grid stays 0, Last1 becomes 0 and every lane line is
         ' written empty.
         If (RadioButton5.Checked = True) Then
             'グリッドサイズ 4分
-            MCthan = 4
+            Grid = 4
         ElseIf (RadioButton6.Checked = True) Then
             'グリッドサイズ 8分
-            MCthan = 8
+            Grid = 8
         ElseIf (RadioButton7.Checked = True) Then
             '12分
-            MCthan = 12
+            Grid = 12
         ElseIf (RadioButton8.Checked = True) Then
             '16分
-            MCthan = 16
+            Grid = 16
         ElseIf (RadioButton9.Checked = True) Then
             '24分
-            MCthan = 24
+            Grid = 24
         ElseIf (RadioButton10.Checked = True) Then
             '32分
-            MCthan = 32
+            Grid = 32
         End If
 
-        Dim Volbar As Decimal
-        Dim Vol1_2 As Integer
-        'Volbar(スクラッチの間隔)
-        'Vol1_2(初期値:小節の長さ)
+        Dim Scratch_Rate As Decimal
+        Dim Measure_Number As Integer
+        'Scratch_Rate(スクラッチの間隔)
+        'Measure_Number(初期値:小節の長さ)
 
-        Vol1_2 = Vol1
+        Measure_Number = Start_Measure
 
-        Dim Vol_3 As String
-        'Vol_3 フォーマット後カウント
-        Vol_3 = String.Format("{0:000}", Vol1)
+        Dim Measure_Text As String
+        'Measure_Text フォーマット後カウント
+        Measure_Text = String.Format("{0:000}", Start_Measure)
 
         Output(1) = ""
         Output(2) = ""
@@ -82,68 +82,68 @@ Partial Public Class Form1
 
         '音定義
 
-        Dim Ton As String
-        Ton = X0
+        Dim Key_Note As String
+        Key_Note = X0
         ' PadLeft only widens, so a value of two or more characters is kept whole.
-        Ton = Ton.PadLeft(2, "0")
+        Key_Note = Key_Note.PadLeft(2, "0")
 
 
         ' 0.125, 0.25 and 0.5 mean one scratch note every 8, 4 or 2 measures. Values of 2 and
-        ' up are notes per span of Vol/s2 equal to 1.
+        ' up are notes per span of Measure_Beats/Beat_Unit equal to 1.
         If (CheckBox4.Checked = True) Then
             'スクラッチの間隔指定した場合
             If (ComboBox2.Text = "8小節") Then
-                Volbar = 0.125
+                Scratch_Rate = 0.125
             ElseIf (ComboBox2.Text = "4小節") Then
-                Volbar = 0.25
+                Scratch_Rate = 0.25
             ElseIf (ComboBox2.Text = "2小節") Then
-                Volbar = 0.5
+                Scratch_Rate = 0.5
             ElseIf (ComboBox2.Text = "1小節") Then
-                Volbar = 1
+                Scratch_Rate = 1
             ElseIf (ComboBox2.Text = "2分") Then
-                Volbar = 2
+                Scratch_Rate = 2
             ElseIf (ComboBox2.Text = "3分") Then
-                Volbar = 3
+                Scratch_Rate = 3
             ElseIf (ComboBox2.Text = "4分") Then
-                Volbar = 4
+                Scratch_Rate = 4
             ElseIf (ComboBox2.Text = "6分") Then
-                Volbar = 6
+                Scratch_Rate = 6
             ElseIf (ComboBox2.Text = "8分") Then
-                Volbar = 8
+                Scratch_Rate = 8
             ElseIf (ComboBox2.Text = "12分") Then
-                Volbar = 12
+                Scratch_Rate = 12
             ElseIf (ComboBox2.Text = "16分") Then
-                Volbar = 16
+                Scratch_Rate = 16
             ElseIf (ComboBox2.Text = "24分") Then
-                Volbar = 24
+                Scratch_Rate = 24
             ElseIf (ComboBox2.Text = "32分") Then
-                Volbar = 32
+                Scratch_Rate = 32
             Else
                 MsgBox("スクラッチの間隔を選んでください。")
                 ' Leaving here happens before anything is appended, so TextBox1 is unchanged.
                 Exit Sub
             End If
         Else
-            ' With Volbar at 0 the turntable line is skipped entirely.
-            Volbar = 0
+            ' With Scratch_Rate at 0 the turntable line is skipped entirely.
+            Scratch_Rate = 0
         End If
 
 
-        Dim Cnt_8 As Integer
+        Dim Scratch_Phase As Integer
 
-        Dim Temporary As Decimal
+        Dim Scratch_Total As Decimal
 
 
-        ' Cnt_8 is never reset per measure, so an uneven scratch pattern keeps its phase into
-        ' the next measure.
-        Cnt_8 = 1
+        ' Scratch_Phase is never reset per measure, so an uneven scratch pattern keeps its phase
+        ' into the next measure.
+        Scratch_Phase = 1
 
 
         '音選定後処理
 
-        Dim Ton2 As String
-        Ton2 = TextBox3.Text
-        Ton2 = Ton2.PadLeft(2, "0")
+        Dim Scratch_Note As String
+        Scratch_Note = TextBox3.Text
+        Scratch_Note = Scratch_Note.PadLeft(2, "0")
 
         Dim Pos As Integer
         Dim C2(), C3(), C3_Buf() As Integer
@@ -154,9 +154,9 @@ Partial Public Class Form1
         '乱数初期化
         Randomize()
 
-        ' Last1 is the steps per measure. Example: grid 16, Vol 3, s2 4 gives 12. Int drops
-        ' fractions, so grid 12, Vol 5, s2 8 gives 7.
-        Last1 = Int((MCthan * Vol) / s2)
+        ' Last1 is the steps per measure. Example: grid 16, Measure_Beats 3, Beat_Unit 4 gives 12.
+        ' Int drops fractions, so grid 12, Measure_Beats 5, Beat_Unit 8 gives 7.
+        Last1 = Int((Grid * Measure_Beats) / Beat_Unit)
 
 
         'P値
@@ -169,7 +169,7 @@ Partial Public Class Form1
 
 
         'NのnでSw
-        For Mes = 1 To Vol2
+        For Mes = 1 To Measure_Count
             ' For an N1 other than 1, 2 or 3 no steps run, but the measure lines are still
             ' written with empty data.
             If N1 = 1 Then
@@ -248,7 +248,7 @@ Partial Public Class Form1
                         ' Only the chosen lane gets the note; the padding below adds "00" to
                         ' the six others. This keeps all seven strings at two characters per
                         ' step.
-                        Output(Beats) = Output(Beats) + Ton
+                        Output(Beats) = Output(Beats) + Key_Note
                     ElseIf (X_State = 1) Then
                         Output(Beats) = Output(Beats) + X1(1, 0)
                     ElseIf (X_State = 2) Then
@@ -479,9 +479,9 @@ Partial Public Class Form1
                             ' Each lane gets either the note or "00", so the seven strings
                             ' stay equal in length.
                             If (C2(0) = lay5) Then
-                                Output(lay5) = Output(lay5) + Ton
+                                Output(lay5) = Output(lay5) + Key_Note
                             ElseIf (C2(1) = lay5) Then
-                                Output(lay5) = Output(lay5) + Ton
+                                Output(lay5) = Output(lay5) + Key_Note
                             Else
                                 Output(lay5) = Output(lay5) + "00"
                             End If
@@ -716,11 +716,11 @@ Partial Public Class Form1
                         'MC固定 ①先にS0にも入ってたバグ
                         For lay5 = 1 To 7
                             If (C2(0) = lay5) Then
-                                Output(lay5) = Output(lay5) + Ton
+                                Output(lay5) = Output(lay5) + Key_Note
                             ElseIf (C2(1) = lay5) Then
-                                Output(lay5) = Output(lay5) + Ton
+                                Output(lay5) = Output(lay5) + Key_Note
                             ElseIf (C2(2) = lay5) Then
-                                Output(lay5) = Output(lay5) + Ton
+                                Output(lay5) = Output(lay5) + Key_Note
                             Else
                                 Output(lay5) = Output(lay5) + "00"
                             End If
@@ -772,80 +772,82 @@ Partial Public Class Form1
             ' data. Lanes 1 to 5 use channels 11 to 15 and lanes 6 and 7 use 18 and 19, with
             ' 16 for the turntable; 17 is never written. Text is only appended, so repeated
             ' runs add after earlier output.
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "11:" + Output(1) + vbCrLf
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "12:" + Output(2) + vbCrLf
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "13:" + Output(3) + vbCrLf
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "14:" + Output(4) + vbCrLf
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "15:" + Output(5) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "11:" + Output(1) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "12:" + Output(2) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "13:" + Output(3) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "14:" + Output(4) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "15:" + Output(5) + vbCrLf
             If (CheckBox4.Checked = True) Then
-                TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "16:"
+                TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "16:"
 
                 'index=0,1
-                Dim Vol5(1) As Decimal
+                Dim Scratch_Split(1) As Decimal
                 '倍数を求める
-                Temporary = Volbar * Vol / s2
+                Scratch_Total = Scratch_Rate * Measure_Beats / Beat_Unit
 
 
-                ' Temporary is the scratch notes per measure. Example: Volbar 8, Vol 4, s2 4
-                ' gives 8, while Volbar 6, Vol 3, s2 4 gives 4.5.
-                If (Volbar >= 2) Then
+                ' Scratch_Total is the scratch notes per measure. Example: Scratch_Rate 8,
+                ' Measure_Beats 4, Beat_Unit 4 gives 8, while Scratch_Rate 6, Measure_Beats 3,
+                ' Beat_Unit 4 gives 4.5.
+                If (Scratch_Rate >= 2) Then
                     '2以上で整数なら
 
-                    If (Temporary Mod 1 = 0) Then
+                    If (Scratch_Total Mod 1 = 0) Then
                         ' A whole count is written back to back, one note per cell, so the
                         ' notes are evenly spaced.
-                        For lay = 1 To Temporary
-                            TextBox1.Text = TextBox1.Text + Ton2
+                        For lay = 1 To Scratch_Total
+                            TextBox1.Text = TextBox1.Text + Scratch_Note
                         Next
                     Else
                         '1以上
-                        Vol5(0) = Volbar * Vol
-                        Vol5(1) = s2
+                        Scratch_Split(0) = Scratch_Rate * Measure_Beats
+                        Scratch_Split(1) = Beat_Unit
 
-                        ' When the count is not whole, the measure is split into Volbar times
-                        ' Vol cells, with a note every s2 cells. Example: Volbar 6, Vol 3, s2
-                        ' 4 gives 18 cells with notes at 1, 5, 9, 13 and 17. Cnt_8 then ends
-                        ' at 3, so the next measure's first note falls on cell 3.
-                        For lay = 1 To Vol5(0)
-                            If (Cnt_8 = 1) Then
+                        ' When the count is not whole, the measure is split into Scratch_Rate times
+                        ' Measure_Beats cells, with a note every Beat_Unit cells. Example:
+                        ' Scratch_Rate 6, Measure_Beats 3, Beat_Unit 4 gives 18 cells with notes at
+                        ' 1, 5, 9, 13 and 17. Scratch_Phase then ends at 3, so the next measure's
+                        ' first note falls on cell 3.
+                        For lay = 1 To Scratch_Split(0)
+                            If (Scratch_Phase = 1) Then
 
 
 
 
-                                TextBox1.Text = TextBox1.Text + Ton2
+                                TextBox1.Text = TextBox1.Text + Scratch_Note
                             Else
                                 TextBox1.Text = TextBox1.Text + "00"
                             End If
 
-                            Cnt_8 = Cnt_8 + 1
+                            Scratch_Phase = Scratch_Phase + 1
 
-                            If (Cnt_8 > Vol5(1)) Then
-                                Cnt_8 = 1
+                            If (Scratch_Phase > Scratch_Split(1)) Then
+                                Scratch_Phase = 1
                             End If
                         Next
 
                     End If
-                ElseIf (Volbar = 1) Then
+                ElseIf (Scratch_Rate = 1) Then
                     ' One note per measure, whatever the measure length.
-                    TextBox1.Text = TextBox1.Text + Ton2
-                ElseIf (Volbar = 0.5) Then
+                    TextBox1.Text = TextBox1.Text + Scratch_Note
+                ElseIf (Scratch_Rate = 0.5) Then
                     ' Mes counts the measures of this run from 1, not the printed number, so
                     ' the first measure of every run gets a note.
                     If (Mes Mod 2 = 1) Then
-                        TextBox1.Text = TextBox1.Text + Ton2
+                        TextBox1.Text = TextBox1.Text + Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text + "00"
                     End If
-                ElseIf (Volbar = 0.25) Then
+                ElseIf (Scratch_Rate = 0.25) Then
                     If (Mes Mod 4 = 1) Then
-                        TextBox1.Text = TextBox1.Text + Ton2
+                        TextBox1.Text = TextBox1.Text + Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text + "00"
 
                     End If
-                ElseIf (Volbar = 0.125) Then
+                ElseIf (Scratch_Rate = 0.125) Then
                     If (Mes Mod 8 = 1) Then
-                        TextBox1.Text = TextBox1.Text + Ton2
+                        TextBox1.Text = TextBox1.Text + Scratch_Note
                     Else
                         TextBox1.Text = TextBox1.Text + "00"
                     End If
@@ -855,13 +857,13 @@ Partial Public Class Form1
 
             End If
 
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "18:" + Output(6) + vbCrLf
-            TextBox1.Text = TextBox1.Text + "#" + Vol_3 + "19:" + Output(7) + vbCrLf + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "18:" + Output(6) + vbCrLf
+            TextBox1.Text = TextBox1.Text + "#" + Measure_Text + "19:" + Output(7) + vbCrLf + vbCrLf
             'データを1つ上へ
-            Vol1_2 = Vol1_2 + 1
+            Measure_Number = Measure_Number + 1
             'データを例:001へフォーマット
-            Vol_3 = String.Format("{0:000}", Vol1_2)
-            ' Lane data is cleared per measure, but Pos and Cnt_8 carry over.
+            Measure_Text = String.Format("{0:000}", Measure_Number)
+            ' Lane data is cleared per measure, but Pos and Scratch_Phase carry over.
             For lay = 1 To 7
                 Output(lay) = ""
             Next
