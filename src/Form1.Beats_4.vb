@@ -2,33 +2,32 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Public Sub Beats_4(ByVal N1 As Integer, ByVal N2 As Integer, ByVal N3 As Integer, ByVal N4 As Integer)
-        ' Notice(0) repeats N4 so beat 1 reads beat 4's chord size at Notice(Index_X - 1).
-        Dim Notice(4) As Integer
-        Notice(0) = N4
-        Notice(1) = N1
-        Notice(2) = N2
-        Notice(3) = N3
-        Notice(4) = N4
-        Dim Max_Note As Integer = NumericUpDown1.Value
+        ' Step_Notes(0) repeats N4 so beat 1 reads beat 4's chord size at Step_Notes(Index_X - 1).
+        Dim Step_Notes(4) As Integer
+        Step_Notes(0) = N4
+        Step_Notes(1) = N1
+        Step_Notes(2) = N2
+        Step_Notes(3) = N3
+        Step_Notes(4) = N4
+        Dim Measure_Beats As Integer = NumericUpDown1.Value
         ' The text is converted to Integer implicitly, so non-numeric text throws
         ' InvalidCastException.
-        Dim Lank As Integer = ComboBox1.Text 'Lank Len
+        Dim Beat_Unit As Integer = ComboBox1.Text
         Dim Start As Integer = NumericUpDown2.Value 'Start Measure
-        ' Len is used as the number of measures written from Start, not as a last measure number.
-        Dim Len As Integer = NumericUpDown3.Value 'End Measure
-        Dim Lank_S As Integer
+        Dim Measure_Count As Integer = NumericUpDown3.Value
+        Dim Grid As Integer
         If RadioButton5.Checked = True Then
-            Lank_S = 4
+            Grid = 4
         ElseIf RadioButton6.Checked = True Then
-            Lank_S = 8
+            Grid = 8
         ElseIf RadioButton7.Checked = True Then
-            Lank_S = 12
+            Grid = 12
         ElseIf RadioButton8.Checked = True Then
-            Lank_S = 16
+            Grid = 16
         ElseIf RadioButton9.Checked = True Then
-            Lank_S = 24
+            Grid = 24
         ElseIf RadioButton10.Checked = True Then
-            Lank_S = 32
+            Grid = 32
         End If
         Dim Index_Measure As Integer = Start
         ' Three-digit measure number: 7 becomes 007.
@@ -45,8 +44,8 @@ Partial Public Class Form1
         ' and sets the cell width.
         Scratch_Time = Scratch_Time.PadLeft(2, "0"c)
         ' Same padding for the cell written on every lit lane when X_State is 0.
-        Dim judge_X1 As String = X0
-        judge_X1 = judge_X1.PadLeft(2, "0"c)
+        Dim Key_Note As String = X0
+        Key_Note = Key_Note.PadLeft(2, "0"c)
         If CheckBox4.Checked = True Then
             ' Labels map to a Scratch value used as a division count below. The 小節 entries are
             ' below 1 and mean one hit every 8, 4, 2 or 1 measures. Any other selection leaves
@@ -88,12 +87,12 @@ Partial Public Class Form1
         Dim Scratch_Count As Integer = 1
         ' Seeds Rnd from the system timer, so each run gives a different pattern.
         Randomize()
-        ' Steps per measure, truncated. Example: Max_Note 4, Lank_S 16, Lank 4 gives 16; 3, 12, 8
-        ' gives 4.5, then 4. No radio button checked leaves Lank_S 0 and the lane lines empty. A
-        ' Lank of 0 makes the quotient infinite or NaN and the conversion to Integer throws.
-        Dim Step_Count As Integer = Int(Max_Note * Lank_S / Lank)
+        ' Steps per measure, truncated. Example: Measure_Beats 4, Grid 16, Beat_Unit 4 gives 16; 3,
+        ' 12, 8 gives 4.5, then 4. No radio button checked leaves Grid 0 and the lane lines empty. A
+        ' Beat_Unit of 0 makes the quotient infinite or NaN and the conversion to Integer throws.
+        Dim Step_Count As Integer = Int(Measure_Beats * Grid / Beat_Unit)
         Dim i1 As Decimal = 1
-        Dim n0, zero_75 As Integer
+        Dim n0, Pick As Integer
         Dim N01(6) As Integer
         N01(0) = 0
         N01(1) = 0
@@ -114,7 +113,7 @@ Partial Public Class Form1
         Note_Index(0, 2) = 0
         Note_Index(0, 3) = 0
         Note_Index(0, 4) = 0
-        For i = 1 To Len
+        For i = 1 To Measure_Count
             ' The branches below add one cell per lane per step, which keeps the seven lane lines
             ' the same length. With X_State outside 0 to 2, or N1 above 6 on the first step, a
             ' step adds nothing.
@@ -139,16 +138,16 @@ Partial Public Class Form1
                 If Index_X = 1 Or Index_X = 2 Or Index_X = 3 Or Index_X = 4 Then
                     ' Lanes left free after the previous beat's chord. Example: a previous chord
                     ' of 2 leaves 5 lanes.
-                    n0 = 7 - Notice(Index_X - 1)
+                    n0 = 7 - Step_Notes(Index_X - 1)
                     If Note_Index(0, Index_X) <> 0 Then
                         Note_Index(1, 0) = Note_Index(0, Index_X)
                     Else
-                        Note_Index(1, 0) = C(n0, Notice(Index_X), Note_Index(0, Index_X))
+                        Note_Index(1, 0) = C(n0, Step_Notes(Index_X), Note_Index(0, Index_X))
                     End If
                     ' Random integer from 1 to Note_Index(1, 0), since Rnd returns a value in [0,
                     ' 1).
-                    zero_75 = Int(Rnd() * Note_Index(1, 0) + 1)
-                    Ret(n0, Notice(Index_X), zero_75, N06(0), N06(1), N06(2), N06(3), N06(4), N06(5))
+                    Pick = Int(Rnd() * Note_Index(1, 0) + 1)
+                    Ret(n0, Step_Notes(Index_X), Pick, N06(0), N06(1), N06(2), N06(3), N06(4), N06(5))
                     Lane_Index = 1
                     Pick_Count = 0
                     ' Values in N06 are read as positions among the lanes still free, not as lane
@@ -156,10 +155,10 @@ Partial Public Class Form1
                     ' counted 1, 2, 3… in Lane_Index, and those whose position is in N06 are kept.
                     ' Example: previous lanes 2 and 5, N06 = 1 and 3, free lanes 1,3,4,6,7, picks
                     ' lanes 1 and 4.
-                    For zero_50 = 1 To 7
-                        If N05(0) <> zero_50 AndAlso N05(1) <> zero_50 AndAlso N05(2) <> zero_50 AndAlso N05(3) <> zero_50 AndAlso N05(4) <> zero_50 AndAlso N05(5) <> zero_50 Then
+                    For Lane = 1 To 7
+                        If N05(0) <> Lane AndAlso N05(1) <> Lane AndAlso N05(2) <> Lane AndAlso N05(3) <> Lane AndAlso N05(4) <> Lane AndAlso N05(5) <> Lane Then
                             If N06(0) = Lane_Index OrElse N06(1) = Lane_Index OrElse N06(2) = Lane_Index OrElse N06(3) = Lane_Index OrElse N06(4) = Lane_Index OrElse N06(5) = Lane_Index Then
-                                N07(Pick_Count) = zero_50
+                                N07(Pick_Count) = Lane
                                 Pick_Count += 1
                             End If
                             Lane_Index += 1
@@ -175,7 +174,7 @@ Partial Public Class Form1
                     If X_State = 0 Then
                         For n As Integer = 1 To 7
                             If N05(0) = n OrElse N05(1) = n OrElse N05(2) = n OrElse N05(3) = n OrElse N05(4) = n OrElse N05(5) = n Then
-                                Notes(n) += judge_X1
+                                Notes(n) += Key_Note
                             Else
                                 Notes(n) += "00"
                             End If
@@ -208,51 +207,51 @@ Partial Public Class Form1
                     Next
                 ElseIf Index_X = 0 Then
                     If N1 = 1 Then
-                        zero_75 = Int(Rnd() * 7 + 1)
+                        Pick = Int(Rnd() * 7 + 1)
                         If X_State = 0 Then
-                            Notes(zero_75) += judge_X1
+                            Notes(Pick) += Key_Note
                         ElseIf X_State = 1 Then
-                            Notes(zero_75) += X1(1, 0)
+                            Notes(Pick) += X1(1, 0)
                         ElseIf X_State = 2 Then
-                            Notes(zero_75) += X2(zero_75)
+                            Notes(Pick) += X2(Pick)
                         End If
                         ' N01 keeps the lit lanes from index 1 for the copy into N06 at the end of
                         ' this branch.
-                        N01(1) = zero_75
-                        For zero_50 = 1 To 7
-                            If zero_75 <> zero_50 Then
-                                Notes(zero_50) += "00"
+                        N01(1) = Pick
+                        For Lane = 1 To 7
+                            If Pick <> Lane Then
+                                Notes(Lane) += "00"
                             End If
                         Next
                     ElseIf N1 = 6 Then
                         ' A chord of 6 is built by picking the one lane left empty.
-                        zero_75 = Int(Rnd() * 7 + 1)
-                        Notes(zero_75) += "00"
+                        Pick = Int(Rnd() * 7 + 1)
+                        Notes(Pick) += "00"
                         If X_State = 0 Then
-                            For zero_50 = 1 To 7
-                                If zero_75 <> zero_50 Then
-                                    Notes(zero_50) += judge_X1
+                            For Lane = 1 To 7
+                                If Pick <> Lane Then
+                                    Notes(Lane) += Key_Note
                                 End If
                             Next
                         ElseIf X_State = 1 Then
                             Dim S0 As Integer = 0
-                            For zero_50 = 1 To 7
-                                If zero_75 <> zero_50 Then
-                                    Notes(zero_50) += X1(1, S0)
+                            For Lane = 1 To 7
+                                If Pick <> Lane Then
+                                    Notes(Lane) += X1(1, S0)
                                     S0 += 1
                                 End If
                             Next
                         ElseIf X_State = 2 Then
-                            For zero_50 = 1 To 7
-                                If zero_75 <> zero_50 Then
-                                    Notes(zero_50) += X2(zero_50)
+                            For Lane = 1 To 7
+                                If Pick <> Lane Then
+                                    Notes(Lane) += X2(Lane)
                                 End If
                             Next
                         End If
                         n0 = 1
-                        For zero_50 = 1 To 7
-                            If zero_75 <> zero_50 Then
-                                N01(n0) = zero_50
+                        For Lane = 1 To 7
+                            If Pick <> Lane Then
+                                N01(n0) = Lane
                                 n0 += 1
                             End If
                         Next
@@ -260,21 +259,21 @@ Partial Public Class Form1
                         ' One draw from 21 values, one per pair of the 7 lanes: the first-lane
                         ' ranges hold 6, 5, 4, 3, 2, 1 values and the Select below gives the
                         ' second, higher lane. Example: 9 gives lanes 2 and 5.
-                        zero_75 = Int(Rnd() * 21 + 1)
-                        If zero_75 >= 1 AndAlso zero_75 <= 6 Then
+                        Pick = Int(Rnd() * 21 + 1)
+                        If Pick >= 1 AndAlso Pick <= 6 Then
                             N06(0) = 1
-                        ElseIf zero_75 >= 7 AndAlso zero_75 <= 11 Then
+                        ElseIf Pick >= 7 AndAlso Pick <= 11 Then
                             N06(0) = 2
-                        ElseIf zero_75 >= 12 AndAlso zero_75 <= 15 Then
+                        ElseIf Pick >= 12 AndAlso Pick <= 15 Then
                             N06(0) = 3
-                        ElseIf zero_75 >= 16 AndAlso zero_75 <= 18 Then
+                        ElseIf Pick >= 16 AndAlso Pick <= 18 Then
                             N06(0) = 4
-                        ElseIf zero_75 = 19 OrElse zero_75 <= 20 Then
+                        ElseIf Pick = 19 OrElse Pick <= 20 Then
                             N06(0) = 5
-                        ElseIf zero_75 = 21 Then
+                        ElseIf Pick = 21 Then
                             N06(0) = 6
                         End If
-                        Select Case zero_75
+                        Select Case Pick
                             Case 1
                                 N06(1) = 2
                             Case 2, 7
@@ -293,66 +292,66 @@ Partial Public Class Form1
                         ' other five lanes. Either way N01 collects the lit lanes from index 1.
                         If N1 = 2 Then
                             If X_State = 0 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
-                                        Notes(zero_50) += judge_X1
-                                        N01(n0) = zero_50
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
+                                        Notes(Lane) += Key_Note
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             ElseIf X_State = 1 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
                                         ' n0 - 1 is the 0-based order of this lane among the lit
                                         ' ones.
-                                        Notes(zero_50) += X1(1, n0 - 1)
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += X1(1, n0 - 1)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             ElseIf X_State = 2 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
-                                        Notes(zero_50) += X2(zero_50)
-                                        N01(n0) = zero_50
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
+                                        Notes(Lane) += X2(Lane)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             End If
                         ElseIf N1 = 5 Then
                             If X_State = 0 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += judge_X1
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += Key_Note
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
                             ElseIf X_State = 1 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += X1(1, n0 - 1)
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += X1(1, n0 - 1)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
                             ElseIf X_State = 2 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += X2(zero_50)
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += X2(Lane)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
@@ -362,19 +361,19 @@ Partial Public Class Form1
                         ' Same scheme for three lanes: 35 values, one per triple, with first-lane
                         ' blocks of 15, 10, 6, 3, 1. The two Selects below give the second and
                         ' third lanes in rising order. Example: 20 gives lanes 2, 4, 5.
-                        zero_75 = Int(Rnd() * 35 + 1)
-                        If zero_75 >= 1 AndAlso zero_75 <= 15 Then
+                        Pick = Int(Rnd() * 35 + 1)
+                        If Pick >= 1 AndAlso Pick <= 15 Then
                             N06(0) = 1
-                        ElseIf zero_75 >= 16 AndAlso zero_75 <= 25 Then
+                        ElseIf Pick >= 16 AndAlso Pick <= 25 Then
                             N06(0) = 2
-                        ElseIf zero_75 >= 26 AndAlso zero_75 <= 31 Then
+                        ElseIf Pick >= 26 AndAlso Pick <= 31 Then
                             N06(0) = 3
-                        ElseIf zero_75 >= 32 AndAlso zero_75 <= 34 Then
+                        ElseIf Pick >= 32 AndAlso Pick <= 34 Then
                             N06(0) = 4
-                        ElseIf zero_75 = 35 Then
+                        ElseIf Pick = 35 Then
                             N06(0) = 5
                         End If
-                        Select Case zero_75
+                        Select Case Pick
                             Case 1, 2, 3, 4, 5
                                 N06(1) = 2
                             Case 6, 7, 8, 9, 16, 17, 18, 19
@@ -387,7 +386,7 @@ Partial Public Class Form1
                                 N06(1) = 6
                         End Select
 
-                        Select Case zero_75
+                        Select Case Pick
                             Case 1
                                 N06(2) = 3
                             Case 2, 6, 16
@@ -405,64 +404,64 @@ Partial Public Class Form1
                         ' the other four lanes.
                         If N1 = 3 Then
                             If X_State = 0 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += judge_X1
-                                        N01(n0) = zero_50
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += Key_Note
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             ElseIf X_State = 1 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += X1(1, n0 - 1)
-                                        N01(n0) = zero_50
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += X1(1, n0 - 1)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             ElseIf X_State = 2 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += X2(zero_50)
-                                        N01(n0) = zero_50
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += X2(Lane)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     Else
-                                        Notes(zero_50) += "00"
+                                        Notes(Lane) += "00"
                                     End If
                                 Next
                             End If
                         ElseIf N1 = 4 Then
                             If X_State = 0 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += judge_X1
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += Key_Note
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
                             ElseIf X_State = 1 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += X1(1, n0 - 1)
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += X1(1, n0 - 1)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
                             ElseIf X_State = 2 Then
-                                For zero_50 = 1 To 7
-                                    If N06(0) = zero_50 OrElse N06(1) = zero_50 OrElse N06(2) = zero_50 Then
-                                        Notes(zero_50) += "00"
+                                For Lane = 1 To 7
+                                    If N06(0) = Lane OrElse N06(1) = Lane OrElse N06(2) = Lane Then
+                                        Notes(Lane) += "00"
                                     Else
-                                        Notes(zero_50) += X2(zero_50)
-                                        N01(n0) = zero_50
+                                        Notes(Lane) += X2(Lane)
+                                        N01(n0) = Lane
                                         n0 += 1
                                     End If
                                 Next
@@ -488,20 +487,20 @@ Partial Public Class Form1
             If CheckBox4.Checked = True Then
                 TextBox1.Text = TextBox1.Text & "#" & Measure & "16:"
                 Dim ScrN(1) As Decimal
-                ' Scratch cells per measure. Example: 8分 with Max_Note 4 and Lank 4 gives 8 cells,
-                ' each a hit. Decimal keeps the Mod 1 whole-number test exact.
-                Dim F6 As Decimal = Scratch * Max_Note / Lank
+                ' Scratch cells per measure. Example: 8分 with Measure_Beats 4 and Beat_Unit 4 gives 8
+                ' cells, each a hit. Decimal keeps the Mod 1 whole-number test exact.
+                Dim F6 As Decimal = Scratch * Measure_Beats / Beat_Unit
                 If Scratch >= 2 AndAlso F6 Mod 1 = 0 Then
                     For F1 As Decimal = 1 To F6
                         TextBox1.Text = TextBox1.Text & Scratch_Time
                     Next
                 ElseIf Scratch >= 2 Then
-                    ' When F6 is fractional, the line has Scratch * Max_Note cells with a hit
-                    ' every Lank cells. Scratch_Count lives outside the measure loop, so the
-                    ' spacing runs on into the next measure. Example: 3分, Max_Note 4, Lank 8 gives
-                    ' 12 cells with hits at 1 and 9, and the next measure hits at cell 5.
-                    ScrN(0) = Scratch * Max_Note
-                    ScrN(1) = Lank
+                    ' When F6 is fractional, the line has Scratch * Measure_Beats cells with a hit
+                    ' every Beat_Unit cells. Scratch_Count lives outside the measure loop, so the
+                    ' spacing runs on into the next measure. Example: 3分, Measure_Beats 4, Beat_Unit 8
+                    ' gives 12 cells with hits at 1 and 9, and the next measure hits at cell 5.
+                    ScrN(0) = Scratch * Measure_Beats
+                    ScrN(1) = Beat_Unit
                     For F1 As Decimal = 1 To ScrN(0)
                         If Scratch_Count = 1 Then
                             TextBox1.Text = TextBox1.Text & Scratch_Time
@@ -514,8 +513,8 @@ Partial Public Class Form1
                         End If
                     Next
                 ElseIf Scratch = 1 Then
-                    ' Below 2, a measure's scratch line is one cell whatever Max_Note and Lank
-                    ' are.
+                    ' Below 2, a measure's scratch line is one cell whatever Measure_Beats and
+                    ' Beat_Unit are.
                     TextBox1.Text = TextBox1.Text & Scratch_Time
                 ElseIf Scratch = 0.5 Then
                     ' Measures are counted from the first one written (i = 1), not from Start: 2小節
