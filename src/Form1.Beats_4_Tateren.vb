@@ -3,49 +3,50 @@ Partial Public Class Form1
 
 #Region "四つ打ち"
     ''' <summary>
-    ''' Writes Rm measures of random notes. N1 to N4 are pattern codes used in turn for each step: 1
-    ''' is one lane, 2 two lanes, 3 three lanes, 6 all lanes but one, 5 all but two, 4 all but
-    ''' three. Each of these codes appends exactly two characters to every lane, so the seven lane
-    ''' strings stay the same length.
+    ''' Writes Measure_Count measures of random notes. N1 to N4 are pattern codes used in turn for
+    ''' each step: 1 is one lane, 2 two lanes, 3 three lanes, 6 all lanes but one, 5 all but two,
+    ''' 4 all but three. Each of these codes appends exactly two characters to every lane, so the
+    ''' seven lane strings stay the same length.
     ''' </summary>
     Public Sub Beats_4_Tateren(ByVal N1 As Integer, ByVal N2 As Integer, ByVal N3 As Integer, ByVal N4 As Integer)
-        Dim Plane(3) As Integer
-        Dim Packet As Integer
-        Plane(0) = N1
-        Plane(1) = N2
-        Plane(2) = N3
-        Plane(3) = N4
+        Dim Step_Notes(3) As Integer
+        Dim Cycle_Step As Integer
+        Step_Notes(0) = N1
+        Step_Notes(1) = N2
+        Step_Notes(2) = N3
+        Step_Notes(3) = N4
         '==================================================
-        Dim D1B As Integer = NumericUpDown1.Value '1小節の拍数
+        Dim Measure_Beats As Integer = NumericUpDown1.Value '1小節の拍数
         ' Text that is not a number throws here.
-        Dim D22 As Integer = ComboBox1.Text '1拍の長さ
+        Dim Beat_Unit As Integer = ComboBox1.Text '1拍の長さ
 
-        Dim SS As Integer = NumericUpDown2.Value '小節数
-        Dim Rm As Integer = NumericUpDown3.Value '繰り返し数
+        Dim Start_Measure As Integer = NumericUpDown2.Value '小節数
+        Dim Measure_Count As Integer = NumericUpDown3.Value '繰り返し数
 
         '種別取得
-        Dim CDts As Decimal
-        Dim Num As Integer
-        ' If no option is checked, Num stays 0, Block is 0 and every lane line of every measure is
+        Dim Scratch_Rate As Decimal
+        Dim Grid As Integer
+        ' If no option is checked, Grid stays 0, Block is 0 and every lane line of every measure is
         ' empty.
         If RadioButton5.Checked Then
-            Num = 4
+            Grid = 4
         ElseIf RadioButton6.Checked Then
-            Num = 8
+            Grid = 8
         ElseIf RadioButton7.Checked Then
-            Num = 12
+            Grid = 12
         ElseIf RadioButton8.Checked Then
-            Num = 16
+            Grid = 16
         ElseIf RadioButton9.Checked Then
-            Num = 24
+            Grid = 24
         ElseIf RadioButton10.Checked Then
-            Num = 32
+            Grid = 32
         End If
         '==================================================
         '譜面出力
-        Dim MCount As Integer = SS
-        ' Measure numbers start at SS and use three digits. For example SS 5 gives "005".
-        Dim MC = String.Format("{0:000}", SS)
+        Dim Measure_Number As Integer = Start_Measure
+        ' Measure numbers start at Start_Measure and use three digits. For example Start_Measure 5
+        ' gives "005".
+        Dim Measure_Text = String.Format("{0:000}", Start_Measure)
         Dim B1 As Integer
         Dim [Set](7) As String, Cons As String
         Dim X0 As String
@@ -56,63 +57,63 @@ Partial Public Class Form1
         X0 = Module1.X0
         ' Padding turns a one-character value into two characters to match the slot width.
         X0 = X0.PadLeft(2, "0"c)
-        ' CDts is the scratch interval as notes per beat-length unit. Values below 1 mean one
-        ' scratch every 2, 4 or 8 measures.
+        ' Scratch_Rate is the scratch interval as notes per beat-length unit. Values below 1 mean
+        ' one scratch every 2, 4 or 8 measures.
         Select Case CheckBox4.Checked
             Case True
                 Select Case ComboBox2.Text
                     Case "8小節"
-                        CDts = 0.125D
+                        Scratch_Rate = 0.125D
                     Case "4小節"
-                        CDts = 0.25D
+                        Scratch_Rate = 0.25D
                     Case "2小節"
-                        CDts = 0.5D
+                        Scratch_Rate = 0.5D
                     Case "1小節"
-                        CDts = 1
+                        Scratch_Rate = 1
                     Case "2分"
-                        CDts = 2
+                        Scratch_Rate = 2
                     Case "3分"
-                        CDts = 3
+                        Scratch_Rate = 3
                     Case "4分"
-                        CDts = 4
+                        Scratch_Rate = 4
                     Case "6分"
-                        CDts = 6
+                        Scratch_Rate = 6
                     Case "8分"
-                        CDts = 8
+                        Scratch_Rate = 8
                     Case "12分"
-                        CDts = 12
+                        Scratch_Rate = 12
                     Case "16分"
-                        CDts = 16
+                        Scratch_Rate = 16
                     Case "24分"
-                        CDts = 24
+                        Scratch_Rate = 24
                     Case "32分"
-                        CDts = 32
+                        Scratch_Rate = 32
                     Case Else
                         MsgBox("スクラッチの間隔を選んでください。")
                         Exit Sub
                 End Select
             Case Else
-                CDts = 0
+                Scratch_Rate = 0
         End Select
-        ' SCLr is declared outside both loops, so the uneven scratch spacing carries across
+        ' Scratch_Phase is declared outside both loops, so the uneven scratch spacing carries across
         ' measures.
-        Dim SCLr As Integer = 1, Ptn As Integer
-        Dim SCLrS As String = TextBox3.Text
-        SCLrS = SCLrS.PadLeft(2, "0"c)
+        Dim Scratch_Phase As Integer = 1, Ptn As Integer
+        Dim Scratch_Note As String = TextBox3.Text
+        Scratch_Note = Scratch_Note.PadLeft(2, "0"c)
         ' Seeds from the timer, so each run gives a different chart.
         Randomize()
-        ' Number of two-character slots per measure. For example Num 16, four beats and a beat
+        ' Number of two-character slots per measure. For example Grid 16, four beats and a beat
         ' length of 4 give 16 slots.
-        Dim Block As Integer = Int(CDbl(Num * D1B) / D22)
+        Dim Block As Integer = Int(Grid * Measure_Beats / Beat_Unit)
         ' Beat is never reset between measures. When Block is not a multiple of 4, the next
         ' measure starts partway through the N1 to N4 cycle.
         Dim Beat As Decimal = 0, Bit As Integer = 0
-        Dim Scclr(2) As Integer
-        For Fg2 = 1 To Rm
+        Dim Lanes(2) As Integer
+        For Fg2 = 1 To Measure_Count
             For Fg1 = 1 To Block
                 ' Selects N1 to N4 by step number, so the pattern repeats every four steps.
-                Packet = (Beat Mod (1 * 4))
-                Select Case Plane(Packet)
+                Cycle_Step = Beat Mod 4
+                Select Case Step_Notes(Cycle_Step)
                     Case 1 '通常
                         ' Rnd is below 1, so Bit is always 1 to 7.
                         Bit = Int(Rnd() * 7 + 1)
@@ -167,38 +168,38 @@ Partial Public Class Form1
                         ' and the two lanes always differ.
                         Select Case Bit
                             Case 1 To 6
-                                Scclr(0) = 1
+                                Lanes(0) = 1
                             Case 7 To 11
-                                Scclr(0) = 2
+                                Lanes(0) = 2
                             Case 12 To 15
-                                Scclr(0) = 3
+                                Lanes(0) = 3
                             Case 16 To 18
-                                Scclr(0) = 4
+                                Lanes(0) = 4
                             Case 19 To 20
-                                Scclr(0) = 5
+                                Lanes(0) = 5
                             Case 21
-                                Scclr(0) = 6
+                                Lanes(0) = 6
                         End Select
                         Select Case Bit
                             Case 1
-                                Scclr(1) = 2
+                                Lanes(1) = 2
                             Case 2, 7
-                                Scclr(1) = 3
+                                Lanes(1) = 3
                             Case 3, 8, 12
-                                Scclr(1) = 4
+                                Lanes(1) = 4
                             Case 4, 9, 13, 16
-                                Scclr(1) = 5
+                                Lanes(1) = 5
                             Case 5, 10, 14, 17, 19
-                                Scclr(1) = 6
+                                Lanes(1) = 6
                             Case 6, 11, 15, 18, 20, 21
-                                Scclr(1) = 7
+                                Lanes(1) = 7
                         End Select
-                        Select Case Plane(Packet)
+                        Select Case Step_Notes(Cycle_Step)
                             Case 2 '風鈴通常
                                 Select Case X_State
                                     Case 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & X0
                                             Else
                                                 [Set](B1) = [Set](B1) & "00"
@@ -207,7 +208,7 @@ Partial Public Class Form1
                                     Case 1
                                         Dim Fg3 As Integer = 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & X1(1, Fg3)
                                                 Fg3 = Fg3 + 1
                                             Else
@@ -216,7 +217,7 @@ Partial Public Class Form1
                                         Next
                                     Case 2
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & X2(B1)
                                             Else
                                                 [Set](B1) = [Set](B1) & "00"
@@ -229,7 +230,7 @@ Partial Public Class Form1
                                 Select Case X_State
                                     Case 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X0
@@ -238,7 +239,7 @@ Partial Public Class Form1
                                     Case 1
                                         Dim Fg3 As Integer = 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X1(1, Fg3)
@@ -247,7 +248,7 @@ Partial Public Class Form1
                                         Next
                                     Case 2
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X2(B1)
@@ -262,46 +263,46 @@ Partial Public Class Form1
                         ' 4, and Bit 35 gives 5, 6 and 7. The three lanes always differ.
                         Select Case Bit
                             Case 1 To 15
-                                Scclr(0) = 1
+                                Lanes(0) = 1
                             Case 16 To 25
-                                Scclr(0) = 2
+                                Lanes(0) = 2
                             Case 26 To 31
-                                Scclr(0) = 3
+                                Lanes(0) = 3
                             Case 32 To 34
-                                Scclr(0) = 4
+                                Lanes(0) = 4
                             Case 35
-                                Scclr(0) = 5
+                                Lanes(0) = 5
                         End Select
                         Select Case Bit
                             Case 1 To 5
-                                Scclr(1) = 2
+                                Lanes(1) = 2
                             Case 6 To 9, 16 To 19
-                                Scclr(1) = 3
+                                Lanes(1) = 3
                             Case 10 To 12, 20 To 22, 26 To 28
-                                Scclr(1) = 4
+                                Lanes(1) = 4
                             Case 13, 14, 23, 24, 29, 30, 32, 33
-                                Scclr(1) = 5
+                                Lanes(1) = 5
                             Case 15, 25, 31, 34, 35
-                                Scclr(1) = 6
+                                Lanes(1) = 6
                         End Select
                         Select Case Bit
                             Case 1
-                                Scclr(2) = 3
+                                Lanes(2) = 3
                             Case 2, 6, 16
-                                Scclr(2) = 4
+                                Lanes(2) = 4
                             Case 3, 7, 10, 17, 20, 26
-                                Scclr(2) = 5
+                                Lanes(2) = 5
                             Case 4, 8, 11, 13, 18, 21, 23, 27, 29, 32
-                                Scclr(2) = 6
+                                Lanes(2) = 6
                             Case 5, 9, 12, 14, 15, 19, 22, 24, 25, 28, 30, 31, 33, 34, 35
-                                Scclr(2) = 7
+                                Lanes(2) = 7
                         End Select
-                        Select Case Plane(Packet)
+                        Select Case Step_Notes(Cycle_Step)
                             Case 3
                                 Select Case X_State
                                     Case 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & X0
                                             Else
                                                 [Set](B1) = [Set](B1) & "00"
@@ -310,7 +311,7 @@ Partial Public Class Form1
                                     Case 1
                                         Dim Fg3 As Integer = 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & X1(1, Fg3)
                                                 Fg3 = Fg3 + 1
                                             Else
@@ -319,7 +320,7 @@ Partial Public Class Form1
                                         Next
                                     Case 2
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & X2(B1)
                                             Else
                                                 [Set](B1) = [Set](B1) & "00"
@@ -332,7 +333,7 @@ Partial Public Class Form1
                                 Select Case X_State
                                     Case 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X0
@@ -341,7 +342,7 @@ Partial Public Class Form1
                                     Case 1
                                         Dim Fg3 As Integer = 0
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X1(1, Fg3)
@@ -350,7 +351,7 @@ Partial Public Class Form1
                                         Next
                                     Case 2
                                         For B1 = 1 To 7
-                                            If Scclr(0) = B1 OrElse Scclr(1) = B1 OrElse Scclr(2) = B1 Then
+                                            If Lanes(0) = B1 OrElse Lanes(1) = B1 OrElse Lanes(2) = B1 Then
                                                 [Set](B1) = [Set](B1) & "00"
                                             Else
                                                 [Set](B1) = [Set](B1) & X2(B1)
@@ -363,60 +364,61 @@ Partial Public Class Form1
             Next
             ' Lanes 1 to 5 go to channels 11 to 15. Lanes 6 and 7 go to 18 and 19, and channel 16
             ' is left for the scratch line.
-            TextBox1.Text = TextBox1.Text & "#" & MC & "11:" & [Set](1) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & MC & "12:" & [Set](2) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & MC & "13:" & [Set](3) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & MC & "14:" & [Set](4) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & MC & "15:" & [Set](5) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "11:" & [Set](1) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "12:" & [Set](2) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "13:" & [Set](3) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "14:" & [Set](4) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "15:" & [Set](5) & vbCrLf
             If CheckBox4.Checked Then
-                TextBox1.Text = TextBox1.Text & "#" & MC & "16:"
-                Dim Cng(1) As Decimal
-                ' ddd is the number of scratch slots per measure. For example "8分" with four beats
-                ' and a beat length of 4 gives ddd 8, so every slot is a scratch.
-                Dim ddd As Decimal = CDts * D1B / D22
-                If CDts >= 2 AndAlso (ddd Mod 1) = 0 Then
-                    For i = 1 To ddd Step 1
-                        TextBox1.Text = TextBox1.Text & SCLrS
+                TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "16:"
+                Dim Scratch_Split(1) As Decimal
+                ' Scratch_Total is the number of scratch slots per measure. For example "8分" with four beats
+                ' and a beat length of 4 gives Scratch_Total 8, so every slot is a scratch.
+                Dim Scratch_Total As Decimal = Scratch_Rate * Measure_Beats / Beat_Unit
+                If Scratch_Rate >= 2 AndAlso (Scratch_Total Mod 1) = 0 Then
+                    For i = 1 To Scratch_Total Step 1
+                        TextBox1.Text = TextBox1.Text & Scratch_Note
                     Next
-                ElseIf CDts >= 2 Then
-                    ' When ddd is fractional, the measure is split into CDts*D1B slots with a
-                    ' scratch on every D22-th slot. For example "3分", four beats and a beat length
-                    ' of 8 give 12 slots with scratches at slots 1 and 9. SCLr ends at 5, so the
-                    ' next measure's first scratch lands on slot 5.
-                    Cng(0) = CDts * D1B
-                    Cng(1) = D22
-                    For j = 1 To Cng(0) Step 1
-                        If SCLr = 1 Then
-                            TextBox1.Text = TextBox1.Text & SCLrS
+                ElseIf Scratch_Rate >= 2 Then
+                    ' When Scratch_Total is fractional, the measure is split into
+                    ' Scratch_Rate*Measure_Beats
+                    ' slots with a scratch on every Beat_Unit-th slot. For example "3分", four beats
+                    ' and a beat length of 8 give 12 slots with scratches at slots 1 and 9.
+                    ' Scratch_Phase ends at 5, so the next measure's first scratch lands on slot 5.
+                    Scratch_Split(0) = Scratch_Rate * Measure_Beats
+                    Scratch_Split(1) = Beat_Unit
+                    For j = 1 To Scratch_Split(0) Step 1
+                        If Scratch_Phase = 1 Then
+                            TextBox1.Text = TextBox1.Text & Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text & "00"
                         End If
-                        SCLr = SCLr + 1
-                        If SCLr > Cng(1) Then
-                            SCLr = 1
+                        Scratch_Phase = Scratch_Phase + 1
+                        If Scratch_Phase > Scratch_Split(1) Then
+                            Scratch_Phase = 1
                         End If
                     Next
-                ElseIf CDts = 1 Then
-                    TextBox1.Text = TextBox1.Text & SCLrS
+                ElseIf Scratch_Rate = 1 Then
+                    TextBox1.Text = TextBox1.Text & Scratch_Note
                 Else '1未満
-                    Select Case CDbl(CDts)
+                    Select Case CDbl(Scratch_Rate)
                         Case 0.5 '1/2間隔出力用
                             ' With Fg2 Mod n = 1, the first measure always gets the scratch,
                             ' followed by every n-th measure after it.
                             If Fg2 Mod 2 = 1 Then
-                                TextBox1.Text = TextBox1.Text & SCLrS
+                                TextBox1.Text = TextBox1.Text & Scratch_Note
                             Else
                                 TextBox1.Text = TextBox1.Text & "00"
                             End If
                         Case 0.25 '1/4間隔出力用
                             If Fg2 Mod 4 = 1 Then
-                                TextBox1.Text = TextBox1.Text & SCLrS
+                                TextBox1.Text = TextBox1.Text & Scratch_Note
                             Else
                                 TextBox1.Text = TextBox1.Text & "00"
                             End If
                         Case 0.125 '1/8間隔出力用
                             If Fg2 Mod 8 = 1 Then
-                                TextBox1.Text = TextBox1.Text & SCLrS
+                                TextBox1.Text = TextBox1.Text & Scratch_Note
                             Else
                                 TextBox1.Text = TextBox1.Text & "00"
                             End If
@@ -424,11 +426,11 @@ Partial Public Class Form1
                 End If
                 TextBox1.Text = TextBox1.Text & vbCrLf
             End If
-            TextBox1.Text = TextBox1.Text & "#" & MC & "18:" & [Set](6) & vbCrLf
-            TextBox1.Text = TextBox1.Text & "#" & MC & "19:" & [Set](7) & vbCrLf & vbCrLf
-            ' Measure numbers keep counting up from SS across repeats.
-            MCount = MCount + 1
-            MC = String.Format("{0:000}", MCount)
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "18:" & [Set](6) & vbCrLf
+            TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "19:" & [Set](7) & vbCrLf & vbCrLf
+            ' Measure numbers keep counting up from Start_Measure across repeats.
+            Measure_Number = Measure_Number + 1
+            Measure_Text = String.Format("{0:000}", Measure_Number)
             ' Clears the lane strings so each measure starts empty. Without this, every measure
             ' would repeat all the notes before it.
             For i = 1 To 7
