@@ -372,8 +372,8 @@ Partial Public Class Form1
             If CheckBox4.Checked Then
                 TextBox1.Text = TextBox1.Text & "#" & Measure_Text & "16:"
                 Dim Scratch_Split(1) As Decimal
-                ' Scratch_Total is the number of scratch slots per measure. For example "8分" with four beats
-                ' and a beat length of 4 gives Scratch_Total 8, so every slot is a scratch.
+                ' Scratch_Total is the number of scratch slots per measure. For example "8分" with four
+                ' beats and a beat length of 4 gives Scratch_Total 8, so every slot is a scratch.
                 Dim Scratch_Total As Decimal = Scratch_Rate * Measure_Beats / Beat_Unit
                 If Scratch_Rate >= 2 AndAlso (Scratch_Total Mod 1) = 0 Then
                     For i = 1 To Scratch_Total Step 1
@@ -381,10 +381,10 @@ Partial Public Class Form1
                     Next
                 ElseIf Scratch_Rate >= 2 Then
                     ' When Scratch_Total is fractional, the measure is split into
-                    ' Scratch_Rate*Measure_Beats
-                    ' slots with a scratch on every Beat_Unit-th slot. For example "3分", four beats
-                    ' and a beat length of 8 give 12 slots with scratches at slots 1 and 9.
-                    ' Scratch_Phase ends at 5, so the next measure's first scratch lands on slot 5.
+                    ' Scratch_Rate*Measure_Beats slots with a scratch on every Beat_Unit-th slot.
+                    ' For example "3分", four beats and a beat length of 8 give 12 slots with
+                    ' scratches at slots 1 and 9. Scratch_Phase ends at 5, so the next measure's
+                    ' first scratch lands on slot 5.
                     Scratch_Split(0) = Scratch_Rate * Measure_Beats
                     Scratch_Split(1) = Beat_Unit
                     For j = 1 To Scratch_Split(0) Step 1
