@@ -14,15 +14,15 @@ Partial Public Class Form1
         Dim Measure_Num As Integer
         Dim StartNum As Integer
         Dim Top_Row As Integer
-        Dim SpeedOrder As Integer
-        Dim Speed_Len As Integer
-        Dim Opinion_sw As Integer
+        Dim Bass_Count As Integer
+        Dim Bass_Phase As Integer
+        Dim Cycle_Step As Integer
         Dim OrgFix As Integer               '小節内TRUE個数
-        Dim OGWA(,) As Integer              '表1行目に小節内の数字を重複無しのランダム乱数を格納
+        Dim Subset_Count(,) As Integer              '表1行目に小節内の数字を重複無しのランダム乱数を格納
         Dim Time_Pri_High As Integer
         Dim SS(4) As Integer
 
-        ' SS(0) mirrors the last count of the cycle, so SS(Opinion_sw - 1) with Opinion_sw = 1
+        ' SS(0) mirrors the last count of the cycle, so SS(Cycle_Step - 1) with Cycle_Step = 1
         ' gives the count of the step before, wrapping round the cycle.
         If Opt = 2 Then
             SS(0) = N2
@@ -62,7 +62,7 @@ Partial Public Class Form1
         End If
 
         Dim Scr_Count As Integer
-        Dim Scrtch_Accel As Decimal
+        Dim Scratch_Rate As Decimal
         Dim key合わせ As Integer = StartNum
         Dim Title_num As String = String.Format("{0:000}", StartNum)     'タイトル番号を合わせる
         Dim TA(7) As String                 '一小節を構成する文字列をTA(0~7)に格納
@@ -79,12 +79,12 @@ Partial Public Class Form1
         Dim Count_Num As Integer
         ' Every lane slot is two characters, with "00" meaning no note, so the note value is
         ' left-padded to two.
-        Dim Zz As String = X0
-        Zz = Zz.PadLeft(2, "0")
-        Dim SpeedBasic As String
+        Dim Key_Note As String = X0
+        Key_Note = Key_Note.PadLeft(2, "0")
+        Dim Bass_Note As String
         Dim WA4() As Integer
-        Dim ike As Integer
-        Dim köld As Integer
+        Dim Pick_Count As Integer
+        Dim Note_Index As Integer
         Dim i As Integer
         Dim Org_Check As Integer
 
@@ -92,37 +92,37 @@ Partial Public Class Form1
         If CheckBox4.Checked = True Then
             Select Case ComboBox2.Text
                 Case "8小節"
-                    Scrtch_Accel = 0.125D
+                    Scratch_Rate = 0.125D
                 Case "4小節"
-                    Scrtch_Accel = 0.25D
+                    Scratch_Rate = 0.25D
                 Case "2小節"
-                    Scrtch_Accel = 0.5D
+                    Scratch_Rate = 0.5D
                 Case "1小節"
-                    Scrtch_Accel = 1
+                    Scratch_Rate = 1
                 Case "2分"
-                    Scrtch_Accel = 2
+                    Scratch_Rate = 2
                 Case "3分"
-                    Scrtch_Accel = 3
+                    Scratch_Rate = 3
                 Case "4分"
-                    Scrtch_Accel = 4
+                    Scratch_Rate = 4
                 Case "6分"
-                    Scrtch_Accel = 6
+                    Scratch_Rate = 6
                 Case "8分"
-                    Scrtch_Accel = 8
+                    Scratch_Rate = 8
                 Case "12分"
-                    Scrtch_Accel = 12
+                    Scratch_Rate = 12
                 Case "16分"
-                    Scrtch_Accel = 16
+                    Scratch_Rate = 16
                 Case "24分"
-                    Scrtch_Accel = 24
+                    Scratch_Rate = 24
                 Case "32分"
-                    Scrtch_Accel = 32
+                    Scratch_Rate = 32
                 Case Else
                     MsgBox("スクラッチの間隔を選んでください。")
                     Return
             End Select
         Else
-            Scrtch_Accel = 0
+            Scratch_Rate = 0
         End If
 
         ' Scr_Count is not reset per measure, so a scratch spacing that does not fit a measure
@@ -145,7 +145,7 @@ Partial Public Class Form1
         P(6) = 0
         ReDim WA(5)
         Wa_Num = 0
-        ReDim OGWA(1, 4)
+        ReDim Subset_Count(1, 4)
         ReDim WA2(5)
         WA2(0) = 0
         WA2(1) = 0
@@ -165,10 +165,10 @@ Partial Public Class Form1
         ' bass on channel 11), and 7 gives 0 (key lanes TA(1..6), bass on channel 19).
         Top_Row = (7 - CInt(NumericUpDown8.Value)) / 6
 
-        SpeedOrder = NumericUpDown9.Value
-        SpeedBasic = TextBox4.Text
-        ' Speed_Len is passed ByRef to BassPlot and kept across measures, like Scr_Count.
-        Speed_Len = 1
+        Bass_Count = NumericUpDown9.Value
+        Bass_Note = TextBox4.Text
+        ' Bass_Phase is passed ByRef to BassPlot and kept across measures, like Scr_Count.
+        Bass_Phase = 1
 
         If Opt = 2 Then
             ' Highest WA index copied after each step. For N1 = 3, N2 = 2 it is 2, so a two-note
@@ -181,23 +181,23 @@ Partial Public Class Form1
         End If
 
         If CheckBox7.Checked = True Then
-            SpeedBasic = TextBox4.Text
-            SpeedBasic = SpeedBasic.PadLeft(2, "0")
+            Bass_Note = TextBox4.Text
+            Bass_Note = Bass_Note.PadLeft(2, "0")
         ElseIf X_State = 0 Then
-            SpeedBasic = Zz
+            Bass_Note = Key_Note
         ElseIf X_State = 1 Then
-            SpeedBasic = Zz
+            Bass_Note = Key_Note
         ElseIf X_State = 2 AndAlso Top_Row = 1 Then
-            SpeedBasic = X2(1)
+            Bass_Note = X2(1)
         Else
-            SpeedBasic = X2(7)
+            Bass_Note = X2(7)
         End If
 
         '''''''キー合わせ＝0割り当てる２個目合わせ20/09/14
-        OGWA(0, 1) = 0
-        OGWA(0, 2) = 0
-        OGWA(0, 3) = 0
-        OGWA(0, 4) = 0
+        Subset_Count(0, 1) = 0
+        Subset_Count(0, 2) = 0
+        Subset_Count(0, 3) = 0
+        Subset_Count(0, 4) = 0
 
 
         '==============================================================================
@@ -214,36 +214,36 @@ Partial Public Class Form1
                     ' ScNote 2 gives 2, 3 gives 3 (Mod 0 becomes Opt), and 4 gives 1. Only the
                     ' very first slot of the whole run gets 0, when it has notes.
                     If (ScNote Mod Opt) = 1 Then
-                        Opinion_sw = 1
+                        Cycle_Step = 1
                     ElseIf (ScNote Mod Opt) = 2 Then
-                        Opinion_sw = 2
+                        Cycle_Step = 2
                     ElseIf (ScNote Mod Opt) = 3 Then
-                        Opinion_sw = 3
+                        Cycle_Step = 3
                     ElseIf (ScNote Mod Opt) = 0 Then
-                        Opinion_sw = Opt
+                        Cycle_Step = Opt
                     End If
                 Else
-                    Opinion_sw = 0
+                    Cycle_Step = 0
                 End If
 
                 '２段打ち時：１小節目と絶対値の小節は省く
-                If Opinion_sw = 1 Or Opinion_sw = 2 Or Opinion_sw = 3 Or Opinion_sw = 4 Then
+                If Cycle_Step = 1 Or Cycle_Step = 2 Or Cycle_Step = 3 Or Cycle_Step = 4 Then
                     ' Lanes left free after excluding those of the previous step, for example 6 -
                     ' 2 = 4 after a two-note step.
-                    OrgFix = 6 - SS(Opinion_sw - 1)
+                    OrgFix = 6 - SS(Cycle_Step - 1)
                     '１個目合わせ20/09/14
-                    If OGWA(0, Opinion_sw) <> 0 Then
-                        OGWA(1, 0) = OGWA(0, Opinion_sw)
+                    If Subset_Count(0, Cycle_Step) <> 0 Then
+                        Subset_Count(1, 0) = Subset_Count(0, Cycle_Step)
                     Else
-                        OGWA(1, 0) = C(OrgFix, SS(Opinion_sw), OGWA(0, Opinion_sw))
+                        Subset_Count(1, 0) = C(OrgFix, SS(Cycle_Step), Subset_Count(0, Cycle_Step))
                     End If
 
-                    ' Uniform whole number from 1 to OGWA(1, 0).
-                    Wa_Num = Int(Rnd() * OGWA(1, 0) + 1)
-                    Call Ret(OrgFix, SS(Opinion_sw), Wa_Num, WA2(0), WA2(1), WA2(2), WA2(3), WA2(4), WA2(5))
+                    ' Uniform whole number from 1 to Subset_Count(1, 0).
+                    Wa_Num = Int(Rnd() * Subset_Count(1, 0) + 1)
+                    Call Ret(OrgFix, SS(Cycle_Step), Wa_Num, WA2(0), WA2(1), WA2(2), WA2(3), WA2(4), WA2(5))
 
                     Count_Num = 1
-                    ike = 0
+                    Pick_Count = 0
 
                     ' Walks the lanes left to right, skipping those in WA (the previous step).
                     ' Count_Num numbers the free lanes 1..OrgFix, and a free lane is taken when
@@ -254,8 +254,8 @@ Partial Public Class Form1
                         Else
                             If WA2(0) = Count_Num Or WA2(1) = Count_Num Or WA2(2) = Count_Num Or _
                                 WA2(3) = Count_Num Or WA2(4) = Count_Num Or WA2(5) = Count_Num Then
-                                WA4(ike) = Num_People
-                                ike = ike + 1
+                                WA4(Pick_Count) = Num_People
+                                Pick_Count = Pick_Count + 1
                             End If
                             Count_Num = Count_Num + 1
                         End If
@@ -271,20 +271,20 @@ Partial Public Class Form1
                         For Num_People = 1 + Top_Row To (6 + Top_Row)
                             If WA(0) = Num_People Or WA(1) = Num_People Or WA(2) = Num_People Or _
                                WA(3) = Num_People Or WA(4) = Num_People Or WA(5) = Num_People Then
-                                TA(Num_People) = TA(Num_People) & Zz
+                                TA(Num_People) = TA(Num_People) & Key_Note
                             Else
                                 TA(Num_People) = TA(Num_People) & "00"
                             End If
                         Next Num_People
                     ElseIf X_State = 1 Then
-                        köld = 0
+                        Note_Index = 0
                         For Num_People = 1 + Top_Row To (6 + Top_Row)
                             If WA(0) = Num_People Or WA(1) = Num_People Or WA(2) = Num_People Or _
                                WA(3) = Num_People Or WA(4) = Num_People Or WA(5) = Num_People Then
                                 ' In X_State 1 each note value is chosen by cycle step and by the
                                 ' note's left-to-right order within the step.
-                                TA(Num_People) = TA(Num_People) & X1(Opinion_sw, köld)
-                                köld = köld + 1
+                                TA(Num_People) = TA(Num_People) & X1(Cycle_Step, Note_Index)
+                                Note_Index = Note_Index + 1
                             Else
                                 TA(Num_People) = TA(Num_People) & "00"
                             End If
@@ -307,14 +307,14 @@ Partial Public Class Form1
                         WA4(Org_Check) = 0
                     Next Org_Check
 
-                ElseIf Opinion_sw = 0 Then
+                ElseIf Cycle_Step = 0 Then
                     ' First slot only: the N1 lanes are drawn directly, with no previous step to
                     ' exclude.
                     If N1 = 1 Then
                         ' Whole number from 1 to 6, shifted onto the active lane range.
                         Wa_Num = Int(Rnd() * 6 + 1) + Top_Row
                         If X_State = 0 Then
-                            TA(Wa_Num) = TA(Wa_Num) & Zz
+                            TA(Wa_Num) = TA(Wa_Num) & Key_Note
                         ElseIf X_State = 1 Then ''''''''''''2017/12/30 X1を利用
                             TA(Wa_Num) = TA(Wa_Num) & X1(1, 0)
                         ElseIf X_State = 2 Then
@@ -333,15 +333,15 @@ Partial Public Class Form1
                         If X_State = 0 Then
                             For Num_People = 1 + Top_Row To (6 + Top_Row)
                                 If Wa_Num <> Num_People Then
-                                    TA(Num_People) = TA(Num_People) & Zz
+                                    TA(Num_People) = TA(Num_People) & Key_Note
                                 End If
                             Next Num_People
                         ElseIf X_State = 1 Then
-                            köld = 0
+                            Note_Index = 0
                             For Num_People = 1 + Top_Row To (6 + Top_Row)
                                 If Wa_Num <> Num_People Then
-                                    TA(Num_People) = TA(Num_People) & X1(1, köld)
-                                    köld = köld + 1
+                                    TA(Num_People) = TA(Num_People) & X1(1, Note_Index)
+                                    Note_Index = Note_Index + 1
                                 End If
                             Next Num_People
                         ElseIf X_State = 2 Then
@@ -396,7 +396,7 @@ Partial Public Class Form1
                             If X_State = 0 Then
                                 For Num_People = 1 + Top_Row To (6 + Top_Row)
                                     If WA(0) = Num_People Or WA(1) = Num_People Then
-                                        TA(Num_People) = TA(Num_People) & Zz
+                                        TA(Num_People) = TA(Num_People) & Key_Note
                                         P(OrgFix) = Num_People
                                         OrgFix = OrgFix + 1
                                     Else
@@ -432,7 +432,7 @@ Partial Public Class Form1
                                     If WA(0) = Num_People Or WA(1) = Num_People Then
                                         TA(Num_People) = TA(Num_People) & "00"
                                     Else
-                                        TA(Num_People) = TA(Num_People) & Zz
+                                        TA(Num_People) = TA(Num_People) & Key_Note
                                         P(OrgFix) = Num_People
                                         OrgFix = OrgFix + 1
                                     End If
@@ -503,7 +503,7 @@ Partial Public Class Form1
                         If X_State = 0 Then
                             For Num_People = 1 + Top_Row To (6 + Top_Row)
                                 If WA(0) = Num_People Or WA(1) = Num_People Or WA(2) = Num_People Then
-                                    TA(Num_People) = TA(Num_People) & Zz
+                                    TA(Num_People) = TA(Num_People) & Key_Note
                                     P(OrgFix) = Num_People
                                     OrgFix = OrgFix + 1
                                 Else
@@ -550,7 +550,7 @@ Partial Public Class Form1
             If Top_Row = 1 Then
                 ' With Top_Row 1, row 1 holds no key notes and channel 11 carries the bass
                 ' pattern.
-                Call BassPlot(Title_num, SpeedOrder, Beat_Num, Beat_Bottom, SpeedBasic, Speed_Len, 1)
+                Call BassPlot(Title_num, Bass_Count, Beat_Num, Beat_Bottom, Bass_Note, Bass_Phase, 1)
             Else
                 TextBox1.Text = TextBox1.Text + "#" & Title_num & "11:" & TA(1) & vbCrLf
             End If
@@ -576,18 +576,18 @@ Partial Public Class Form1
 
                 ' Scratch objects per measure, for example 8ths in 4/4: 8 * 4 / 4 = 8 objects,
                 ' every slot filled.
-                Speed_Cal_Dot = Scrtch_Accel * Beat_Num / Beat_Bottom
+                Speed_Cal_Dot = Scratch_Rate * Beat_Num / Beat_Bottom
 
                 ' Mod 1 = 0 tests for a whole number of objects per measure.
-                If Scrtch_Accel >= 2 And (Speed_Cal_Dot Mod 1) = 0 Then
+                If Scratch_Rate >= 2 And (Speed_Cal_Dot Mod 1) = 0 Then
                     For i_sc = 1 To Speed_Cal_Dot Step 1
                         TextBox1.Text = TextBox1.Text + Scratch_Basic
                     Next i_sc
-                ElseIf Scrtch_Accel >= 2 Then
-                    ' Uneven case: Scrtch_Accel * Beat_Num slots with a scratch every Beat_Bottom
+                ElseIf Scratch_Rate >= 2 Then
+                    ' Uneven case: Scratch_Rate * Beat_Num slots with a scratch every Beat_Bottom
                     ' slots. For example, quarters in 3/8 give 12 slots with scratches at slots 1
                     ' and 9, then slot 5 of the next measure.
-                    Size_Speed(0) = Scrtch_Accel * Beat_Num
+                    Size_Speed(0) = Scratch_Rate * Beat_Num
                     Size_Speed(1) = Beat_Bottom
                     For j_sc = 1 To Size_Speed(0) Step 1
                         If Scr_Count = 1 Then
@@ -600,9 +600,9 @@ Partial Public Class Form1
                             Scr_Count = 1
                         End If
                     Next j_sc
-                ElseIf Scrtch_Accel = 1 Then
+                ElseIf Scratch_Rate = 1 Then
                     TextBox1.Text = TextBox1.Text + Scratch_Basic
-                ElseIf Scrtch_Accel = 1 / 2 Then
+                ElseIf Scratch_Rate = 1 / 2 Then
                     ' Measures 1, 3, 5 and so on carry the single scratch, while the others are
                     ' written as "00".
                     If (Num_Measure Mod 2) = 1 Then
@@ -610,13 +610,13 @@ Partial Public Class Form1
                     Else
                         TextBox1.Text = TextBox1.Text + "00"
                     End If
-                ElseIf Scrtch_Accel = 1 / 4 Then
+                ElseIf Scratch_Rate = 1 / 4 Then
                     If (Num_Measure Mod 4) = 1 Then
                         TextBox1.Text = TextBox1.Text + Scratch_Basic
                     Else
                         TextBox1.Text = TextBox1.Text + "00"
                     End If
-                ElseIf Scrtch_Accel = 1 / 8 Then
+                ElseIf Scratch_Rate = 1 / 8 Then
                     If (Num_Measure Mod 8) = 1 Then
                         TextBox1.Text = TextBox1.Text + Scratch_Basic
                     Else
@@ -634,7 +634,7 @@ Partial Public Class Form1
             'BASS
             '=================================================
             If Top_Row = 0 Then
-                Call BassPlot(Title_num, SpeedOrder, Beat_Num, Beat_Bottom, SpeedBasic, Speed_Len, 7)
+                Call BassPlot(Title_num, Bass_Count, Beat_Num, Beat_Bottom, Bass_Note, Bass_Phase, 7)
                 TextBox1.Text = TextBox1.Text + vbCrLf
             Else
                 TextBox1.Text = TextBox1.Text + "#" & Title_num & "19:" & TA(7) & vbCrLf & vbCrLf
@@ -645,8 +645,8 @@ Partial Public Class Form1
             ' digits.
             Title_num = String.Format("{0:000}", key合わせ)     'タイトル番号を合わせる
             ' The lane strings are emptied so the next measure starts fresh.
-            For ike = 1 To 7
-                TA(ike) = ""
+            For Pick_Count = 1 To 7
+                TA(Pick_Count) = ""
             Next
         Next
     End Sub
