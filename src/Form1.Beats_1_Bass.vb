@@ -684,37 +684,37 @@ Partial Public Class Form1
 
                 TextBox1.Text = TextBox1.Text + "#" + cc + "16:"
 
-                Dim scr_numO(1) As Decimal
-                Dim scr_numO1 As Decimal
-                Dim scrupdow As String
-                scrupdow = TextBox3.Text
-                scrupdow = scrupdow.PadLeft(2, "0")
-                scr_numO1 = scr_wait * tty / tus
+                Dim Scratch_Split(1) As Decimal
+                Dim Scratch_Total As Decimal
+                Dim Scratch_Note As String
+                Scratch_Note = TextBox3.Text
+                Scratch_Note = Scratch_Note.PadLeft(2, "0")
+                Scratch_Total = scr_wait * tty / tus
 
-                ' scr_numO1 is the scratch cell count for the measure, and Mod 1 = 0 tests that it
-                ' is whole. Example: 4 per measure with tty 3 and tus 4 gives 3 cells, each a
+                ' Scratch_Total is the scratch cell count for the measure, and Mod 1 = 0 tests that
+                ' it is whole. Example: 4 per measure with tty 3 and tus 4 gives 3 cells, each a
                 ' scratch.
-                If scr_wait >= 2 AndAlso scr_numO1 Mod 1 = 0 Then
-                    For scrm = 1 To scr_numO1 Step 1
-                        TextBox1.Text = TextBox1.Text + scrupdow
+                If scr_wait >= 2 AndAlso Scratch_Total Mod 1 = 0 Then
+                    For scrm = 1 To Scratch_Total Step 1
+                        TextBox1.Text = TextBox1.Text + Scratch_Note
                     Next
                 ElseIf scr_wait >= 2 Then
                     ' When the scratch count is fractional, the line gets scr_wait * tty cells
                     ' with a scratch every tus-th cell. Example: 6 per measure, tty 3, tus 4 gives
                     ' 18 cells with scratches on 1, 5, 9, 13, 17. m then starts the next measure
                     ' at 3.
-                    scr_numO(0) = scr_wait * tty
-                    scr_numO(1) = tus
+                    Scratch_Split(0) = scr_wait * tty
+                    Scratch_Split(1) = tus
 
-                    For scrm = 1 To scr_numO(0) Step 1
+                    For scrm = 1 To Scratch_Split(0) Step 1
                         If m = 1 Then
-                            TextBox1.Text = TextBox1.Text + scrupdow
+                            TextBox1.Text = TextBox1.Text + Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text + "00"
                         End If
 
                         m = m + 1
-                        If m > scr_numO(1) Then
+                        If m > Scratch_Split(1) Then
                             m = 1
                         End If
                     Next
@@ -724,10 +724,10 @@ Partial Public Class Form1
                     ' 1/k places the scratch where cb Mod k = 1, so the first generated measure
                     ' always gets one; 1/4 hits measures 1, 5, 9 of the run.
                     If scr_wait = 1 Then
-                        TextBox1.Text = TextBox1.Text + scrupdow
+                        TextBox1.Text = TextBox1.Text + Scratch_Note
                     ElseIf scr_wait = 1 / 2 Then
                         If cb Mod 2 = 1 Then
-                            TextBox1.Text = TextBox1.Text + scrupdow
+                            TextBox1.Text = TextBox1.Text + Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text + "00"
                         End If
@@ -735,14 +735,14 @@ Partial Public Class Form1
                     ElseIf scr_wait = 1 / 4 Then
 
                         If cb Mod 4 = 1 Then
-                            TextBox1.Text = TextBox1.Text + scrupdow
+                            TextBox1.Text = TextBox1.Text + Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text + "00"
                         End If
                     ElseIf scr_wait = 1 / 8 Then
 
                         If cb Mod 8 = 1 Then
-                            TextBox1.Text = TextBox1.Text + scrupdow
+                            TextBox1.Text = TextBox1.Text + Scratch_Note
                         Else
                             TextBox1.Text = TextBox1.Text + "00"
                         End If
