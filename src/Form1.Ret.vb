@@ -1,8 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Part2"
-
     ''' <summary>
     ''' Maps the 1-based rank A to the A-th N-lane subset of lanes 1 to K, in lexicographic order,
     ''' and writes its lanes in ascending order into w0 to w(N-1). Slots from wN upward are never
@@ -722,6 +720,4 @@ Partial Public Class Form1
         End If
     End Sub
 
-
-#End Region
 End Class
