@@ -210,7 +210,7 @@ Partial Public Class Form1
                     ElseIf t3 >= 16 AndAlso t3 <= 18 Then
                         '110__0
                         Lanes(0) = 4
-                    ElseIf t3 = 19 OrElse t3 <= 20 Then
+                    ElseIf t3 = 19 OrElse t3 = 20 Then
                         '11_00
                         Lanes(0) = 5
                     ElseIf t3 = 21 Then

@@ -235,7 +235,7 @@ Partial Public Class Form1
                         R(0) = 3
                     ElseIf s >= 16 AndAlso s <= 18 Then
                         R(0) = 4
-                    ElseIf s = 19 OrElse s <= 20 Then
+                    ElseIf s = 19 OrElse s = 20 Then
                         R(0) = 5
                     ElseIf s = 21 Then
                         R(0) = 6

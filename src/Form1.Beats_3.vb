@@ -281,7 +281,7 @@ Partial Public Class Form1
                             LNs_no(0) = 3
                         ElseIf 16 <= Pick AndAlso Pick <= 18 Then
                             LNs_no(0) = 4
-                        ElseIf 19 = Pick OrElse Pick <= 20 Then
+                        ElseIf 19 = Pick OrElse Pick = 20 Then
                             LNs_no(0) = 5
                         ElseIf Pick = 21 Then
                             LNs_no(0) = 6

@@ -172,7 +172,7 @@ Partial Public Class Form1
                         RC(0) = 3
                     ElseIf NK >= 16 AndAlso NK <= 18 Then
                         RC(0) = 4
-                    ElseIf NK = 19 OrElse NK <= 20 Then
+                    ElseIf NK = 19 OrElse NK = 20 Then
                         RC(0) = 5
                     ElseIf NK = 21 Then
                         RC(0) = 6

@@ -268,7 +268,7 @@ Partial Public Class Form1
                             N06(0) = 3
                         ElseIf Pick >= 16 AndAlso Pick <= 18 Then
                             N06(0) = 4
-                        ElseIf Pick = 19 OrElse Pick <= 20 Then
+                        ElseIf Pick = 19 OrElse Pick = 20 Then
                             N06(0) = 5
                         ElseIf Pick = 21 Then
                             N06(0) = 6

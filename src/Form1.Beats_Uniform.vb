@@ -474,7 +474,7 @@ Partial Public Class Form1
                             NotesAssignment(0) = 3
                         ElseIf RandomValue >= 16 AndAlso RandomValue <= 18 Then
                             NotesAssignment(0) = 4
-                        ElseIf RandomValue = 19 OrElse RandomValue <= 20 Then
+                        ElseIf RandomValue = 19 OrElse RandomValue = 20 Then
                             NotesAssignment(0) = 5
                         ElseIf RandomValue = 21 Then
                             NotesAssignment(0) = 6
