@@ -11,12 +11,12 @@ Partial Public Class Form1
         Dim TrackNum As Integer
         Dim iNoteCodeA(,) As Integer
         Dim aiMax As Integer
-        ' The array is read as i(aiNoteData - 1) for the chord size of the step before and
-        ' i(aiNoteData) for the current step's size. Chord sizes run N1, N2, N1, N2 across the
-        ' whole run.
-        Dim i() As Integer = {N2, N1, N2}
+        ' The array is read as iStepNotes(aiNoteData - 1) for the chord size of the step before and
+        ' iStepNotes(aiNoteData) for the current step's size. Chord sizes run N1, N2, N1, N2 across
+        ' the whole run.
+        Dim iStepNotes() As Integer = {N2, N1, N2}
         Dim dI As Decimal
-        Dim iCode As Integer
+        Dim iGrid As Integer
 
         Dim Num As Integer
 
@@ -28,31 +28,31 @@ Partial Public Class Form1
         Dim aiXCount As Integer
 
         Dim iBeats As Integer
-        Dim iRemainder As Integer
+        Dim iBeatUnit As Integer
 
         Dim strSuCha As String
         Dim iSuChaCount As Integer
 
         iBeats = CInt(NumericUpDown1.Value)
         ' CInt throws if the combo box text is not a number.
-        iRemainder = CInt(ComboBox1.Text)
+        iBeatUnit = CInt(ComboBox1.Text)
         iMeasure = CInt(NumericUpDown2.Value)
         iMeasureLength = CInt(NumericUpDown3.Value)
 
-        ' If no button is checked, iCode stays 0 and Temp is 0, so each measure is written with
+        ' If no button is checked, iGrid stays 0 and iSteps is 0, so each measure is written with
         ' empty lane lines.
         If RadioButton5.Checked = True Then
-            iCode = 4
+            iGrid = 4
         ElseIf RadioButton6.Checked = True Then
-            iCode = 8
+            iGrid = 8
         ElseIf RadioButton7.Checked = True Then
-            iCode = 12
+            iGrid = 12
         ElseIf RadioButton8.Checked = True Then
-            iCode = 16
+            iGrid = 16
         ElseIf RadioButton9.Checked = True Then
-            iCode = 24
+            iGrid = 24
         ElseIf RadioButton10.Checked = True Then
-            iCode = 32
+            iGrid = 32
         End If
 
         Num = iMeasure
@@ -60,16 +60,16 @@ Partial Public Class Form1
         ' Index 0 is unused; lanes are numbered 1 to 7.
         aasP = New String(7) {}
 
-        For Euh = 1 To 7
-            aasP(Euh) = ""
+        For iLane = 1 To 7
+            aasP(iLane) = ""
         Next
 
-        Dim strMeasure As String
+        Dim strKeyNote As String
         Dim iMeasureSu As Integer
 
-        strMeasure = X0
+        strKeyNote = X0
         ' PadLeft only pads: "5" becomes "05", but three or more characters are kept as they are.
-        strMeasure = strMeasure.PadLeft(2, "0")
+        strKeyNote = strKeyNote.PadLeft(2, "0")
 
         Dim iSuChaGap As Decimal
 
@@ -125,10 +125,10 @@ Partial Public Class Form1
         Randomize()
         'notecode
 
-        Dim Temp As Integer = Int(iCode * iBeats / iRemainder)
+        Dim iSteps As Integer = Int(iGrid * iBeats / iBeatUnit)
 
-        ' Temp above is the number of steps per measure: iCode divisions of a whole note, scaled
-        ' by iBeats/iRemainder. For example, 16 in 3/4 gives 12, and 12 in 3/8 gives 4.5, which
+        ' iSteps above is the number of steps per measure: iGrid divisions of a whole note, scaled
+        ' by iBeats/iBeatUnit. For example, 16 in 3/4 gives 12, and 12 in 3/8 gives 4.5, which
         ' Int cuts to 4.
         dI = 1
         Dim iNoteGroup() As Integer = {0, 0, 0, 0, 0, 0, 0}
@@ -149,7 +149,7 @@ Partial Public Class Form1
 
         For iMeasureSu = 1 To iMeasureLength
 
-            For iBeat = 1 To Temp
+            For iBeat = 1 To iSteps
 
                 ' dI equals 1 only on the very first step of the call. Only that step, when it has
                 ' notes, draws lanes freely; every later step draws from the lanes the previous step
@@ -172,19 +172,19 @@ Partial Public Class Form1
 
                     ' This is the number of free lanes: seven minus the size of the previous
                     ' chord. For example, after a 2-note chord, 5 lanes are free.
-                    TrackNum = 7 - i(aiNoteData - 1)
+                    TrackNum = 7 - iStepNotes(aiNoteData - 1)
 
                     If iNoteCodeA(0, aiNoteData) <> 0 Then
                         iNoteCodeA(1, 0) = iNoteCodeA(0, aiNoteData)
                     Else
-                        iNoteCodeA(1, 0) = C(TrackNum, i(aiNoteData), iNoteCodeA(0, aiNoteData))
+                        iNoteCodeA(1, 0) = C(TrackNum, iStepNotes(aiNoteData), iNoteCodeA(0, aiNoteData))
                     End If
 
                     'NoteCode
                     aiX = Int(Rnd() * iNoteCodeA(1, 0) + 1)
 
 
-                    Ret(TrackNum, i(aiNoteData), aiX, aiNoteCodeO(0), aiNoteCodeO(1), aiNoteCodeO(2), aiNoteCodeO(3), aiNoteCodeO(4), aiNoteCodeO(5))
+                    Ret(TrackNum, iStepNotes(aiNoteData), aiX, aiNoteCodeO(0), aiNoteCodeO(1), aiNoteCodeO(2), aiNoteCodeO(3), aiNoteCodeO(4), aiNoteCodeO(5))
 
                     aiNum = 1
                     aiB = 0
@@ -214,7 +214,7 @@ Partial Public Class Form1
                     If X_State = 0 Then
                         For aiArray = 1 To 7
                             If aiNoteCode(0) = aiArray Or aiNoteCode(1) = aiArray Or aiNoteCode(2) = aiArray Or aiNoteCode(3) = aiArray Or aiNoteCode(4) = aiArray Or aiNoteCode(5) = aiArray Then
-                                aasP(aiArray) = aasP(aiArray) + strMeasure
+                                aasP(aiArray) = aasP(aiArray) + strKeyNote
                             Else
                                 aasP(aiArray) = aasP(aiArray) + "00"
                             End If
@@ -252,7 +252,7 @@ Partial Public Class Form1
                     If N1 = 1 Then
                         aiX = Int(Rnd() * 7 + 1)
                         If X_State = 0 Then
-                            aasP(aiX) = aasP(aiX) + strMeasure
+                            aasP(aiX) = aasP(aiX) + strKeyNote
                         ElseIf X_State = 1 Then
                             aasP(aiX) = aasP(aiX) + X1(1, 0)
                         ElseIf X_State = 2 Then
@@ -276,7 +276,7 @@ Partial Public Class Form1
                             For aiArray = 1 To 7
 
                                 If aiX <> aiArray Then
-                                    aasP(aiArray) = aasP(aiArray) + strMeasure
+                                    aasP(aiArray) = aasP(aiArray) + strKeyNote
                                 End If
 
                             Next
@@ -362,7 +362,7 @@ Partial Public Class Form1
                                 For aiArray = 1 To 7
 
                                     If aiNoteCode(0) = aiArray Or aiNoteCode(1) = aiArray Then
-                                        aasP(aiArray) = aasP(aiArray) + strMeasure
+                                        aasP(aiArray) = aasP(aiArray) + strKeyNote
                                         iNoteGroup(TrackNum) = aiArray
                                         TrackNum = TrackNum + 1
                                     Else
@@ -406,7 +406,7 @@ Partial Public Class Form1
                                     If aiNoteCode(0) = aiArray Or aiNoteCode(1) = aiArray Then
                                         aasP(aiArray) = aasP(aiArray) + "00"
                                     Else
-                                        aasP(aiArray) = aasP(aiArray) + strMeasure
+                                        aasP(aiArray) = aasP(aiArray) + strKeyNote
                                         iNoteGroup(TrackNum) = aiArray
                                         TrackNum = TrackNum + 1
                                     End If
@@ -495,7 +495,7 @@ Partial Public Class Form1
                                 For aiArray = 1 To 7
 
                                     If aiNoteCode(0) = aiArray Or aiNoteCode(1) = aiArray Or aiNoteCode(2) = aiArray Then
-                                        aasP(aiArray) = aasP(aiArray) + strMeasure
+                                        aasP(aiArray) = aasP(aiArray) + strKeyNote
                                         iNoteGroup(TrackNum) = aiArray
                                         TrackNum = TrackNum + 1
                                     Else
@@ -538,7 +538,7 @@ Partial Public Class Form1
                                     If aiNoteCode(0) = aiArray Or aiNoteCode(1) = aiArray Or aiNoteCode(2) = aiArray Then
                                         aasP(aiArray) = aasP(aiArray) + "00"
                                     Else
-                                        aasP(aiArray) = aasP(aiArray) + strMeasure
+                                        aasP(aiArray) = aasP(aiArray) + strKeyNote
                                         iNoteGroup(TrackNum) = aiArray
                                         TrackNum = TrackNum + 1
 
@@ -614,7 +614,7 @@ Partial Public Class Form1
 
                 ' This is the count of scratch notes in one measure. For example, 8分 in 4/4 gives
                 ' 8 × 4 / 4 = 8.
-                iSuChaCrossingPoint = (iSuChaGap * iBeats) / iRemainder
+                iSuChaCrossingPoint = (iSuChaGap * iBeats) / iBeatUnit
 
                 ' A whole count means the measure is split into exactly that many slots, each
                 ' holding a scratch note.
@@ -624,10 +624,10 @@ Partial Public Class Form1
                     Next
                 ElseIf Not iSuChaGap < 2 Then
                     ' For a fractional count, the measure is written in gap × beats slots with a
-                    ' note every iRemainder slots. For example, 4分 in 7/8 gives 28 slots with
+                    ' note every iBeatUnit slots. For example, 4分 in 7/8 gives 28 slots with
                     ' notes at 1, 9, 17, 25, and the next measure starts its first note at slot 5.
                     iSuChaStartStop(0) = iSuChaGap * iBeats
-                    iSuChaStartStop(1) = iRemainder
+                    iSuChaStartStop(1) = iBeatUnit
 
                     For isuCha = 1 To iSuChaStartStop(0)
 
@@ -688,8 +688,8 @@ Partial Public Class Form1
             MeasureS = String.Format("{0:000}", Num)
 
             ' Lanes are emptied so the next measure starts its own slot strings.
-            For euh = 1 To 7
-                aasP(euh) = ""
+            For iLane = 1 To 7
+                aasP(iLane) = ""
             Next
 
 
