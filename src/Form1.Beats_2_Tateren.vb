@@ -2,7 +2,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Appends scratch_interval bars of seven key lanes to TextBox1, keeping its existing text.
+    ''' Appends measure_count bars of seven key lanes to TextBox1, keeping its existing text.
     ''' Steps alternate between N1 (even steps) and N2 (odd steps) as the number of keys struck,
     ''' from 1 to 6.
     ''' </summary>
@@ -16,28 +16,28 @@ Partial Public Class Form1
         '白鍵連打
         Dim i As Integer
 
-        Dim time_1, time_2, i_sum, scratch_time, scratch_interval As Integer
+        Dim measure_beats, beat_unit, i_sum, start_measure, measure_count As Integer
 
 
-        time_1 = NumericUpDown1.Value
+        measure_beats = NumericUpDown1.Value
         ' Text that is not a number makes CType throw InvalidCastException.
-        time_2 = CType(ComboBox1.Text, Integer)
-        scratch_time = NumericUpDown2.Value
-        scratch_interval = NumericUpDown3.Value
+        beat_unit = CType(ComboBox1.Text, Integer)
+        start_measure = NumericUpDown2.Value
+        measure_count = NumericUpDown3.Value
 
-        Dim Resolve As Integer
+        Dim grid As Integer
         If RadioButton5.Checked = True Then
-            Resolve = 4
+            grid = 4
         ElseIf RadioButton6.Checked = True Then
-            Resolve = 8
+            grid = 8
         ElseIf RadioButton7.Checked = True Then
-            Resolve = 12
+            grid = 12
         ElseIf RadioButton8.Checked = True Then
-            Resolve = 16
+            grid = 16
         ElseIf RadioButton9.Checked = True Then
-            Resolve = 24
+            grid = 24
         ElseIf RadioButton10.Checked = True Then
-            Resolve = 32
+            grid = 32
         End If
 
         Dim bar_count As Integer
@@ -46,7 +46,7 @@ Partial Public Class Form1
 
         ' The first bar number comes from NumericUpDown2 and is padded to three digits, so 7
         ' becomes "007".
-        Dim time_index As Integer = scratch_time
+        Dim time_index As Integer = start_measure
         Dim time As String = String.Format("{0:000}", time_index)
 
 
@@ -126,9 +126,9 @@ Partial Public Class Form1
 
         Randomize()
 
-        ' Steps per bar, truncated. Resolve 16 in 3/4 gives 12, and 12 in 5/8 gives 7.5, which
-        ' becomes 7. With no radio checked, Resolve stays 0 and every lane line is empty.
-        i_sum = Int(Resolve * time_1 / time_2)
+        ' Steps per bar, truncated. grid 16 in 3/4 gives 12, and 12 in 5/8 gives 7.5, which
+        ' becomes 7. With no radio checked, grid stays 0 and every lane line is empty.
+        i_sum = Int(grid * measure_beats / beat_unit)
 
         Dim k As Integer = 0
 
@@ -142,7 +142,7 @@ Partial Public Class Form1
         Dim R(2) As Integer
 
         ' Runs once per bar, NumericUpDown3 times.
-        For bar = 1 To scratch_interval '小節(scratch_interval回増える)
+        For bar = 1 To measure_count '小節(scratch_interval回増える)
 
             For i = 1 To i_sum 'resolve*timeの数字が1刻み増えていく
 
@@ -481,7 +481,7 @@ Partial Public Class Form1
                 Dim R2(1), RR As Decimal
                 ' RR is the number of scratch hits in this bar. For example, "8分" in 3/4 gives 6
                 ' cells, all hits.
-                RR = scratch_interval2 * time_1 / time_2
+                RR = scratch_interval2 * measure_beats / beat_unit
 
                 If scratch_interval2 >= 2 AndAlso RR Mod 1 = 0 Then
 
@@ -495,8 +495,8 @@ Partial Public Class Form1
                     ' When RR is fractional, the bar is cut finer. "8分" in 5/16 gives RR 2.5, so
                     ' 40 cells are written with a hit every 16th cell, one per eighth note.
                     ' bar_count is kept between bars so the spacing carries across bar lines.
-                    R2(0) = scratch_interval2 * time_1
-                    R2(1) = time_2
+                    R2(0) = scratch_interval2 * measure_beats
+                    R2(1) = beat_unit
                     For i2 = 1 To R2(0)
 
                         If bar_count = 1 Then
