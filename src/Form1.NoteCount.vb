@@ -65,7 +65,7 @@ Partial Public Class Form1
         Dim NUexall As Decimal
         Dim RealTN As Decimal
         Dim TotalN As Decimal
-        Dim Begin, Max, Bunshi, Bunbo, Kamen, S4, T1, T2, T3, T4, saraNotes As Integer
+        Dim Begin, Max, Bunshi, Bunbo, Grid, S4, T1, T2, T3, T4, saraNotes As Integer
         Dim TLN4, hosei, Mod3 As Integer
         Dim SaraBoo As Boolean
         Dim A1, A2, A3, X3 As Decimal
@@ -87,19 +87,19 @@ Partial Public Class Form1
         T3 = Convert.ToInt32(NumericUpDown6.Value)
         T4 = Convert.ToInt32(NumericUpDown7.Value)
 
-        ' If no spacing button is checked, Kamen stays 0 and every note count comes out 0.
+        ' If no spacing button is checked, Grid stays 0 and every note count comes out 0.
         If RadioButton5.Checked = True Then
-            Kamen = 4
+            Grid = 4
         ElseIf RadioButton6.Checked = True Then
-            Kamen = 8
+            Grid = 8
         ElseIf RadioButton7.Checked = True Then
-            Kamen = 12
+            Grid = 12
         ElseIf RadioButton8.Checked = True Then
-            Kamen = 16
+            Grid = 16
         ElseIf RadioButton9.Checked = True Then
-            Kamen = 24
+            Grid = 24
         ElseIf RadioButton10.Checked = True Then
-            Kamen = 32
+            Grid = 32
         End If
 
         If RadioButton1.Checked Then
@@ -125,7 +125,7 @@ Partial Public Class Form1
             T4 = 0
         End If
 
-        ' Kamen was already read above, so moving the selection to RadioButton8 here does not
+        ' Grid was already read above, so moving the selection to RadioButton8 here does not
         ' change this pass's spacing.
         If ComboBox1.Text = "4" Then
             If Begin = 2 And Bunshi = 1 Then
@@ -155,17 +155,17 @@ Partial Public Class Form1
             If Begin = 1 Then
                 ' Notes per measure = spacing × T1 × numerator ÷ denominator. For example, 16 × 2
                 ' × 3 ÷ 4 = 24.
-                X3 = Kamen * T1 * Bunshi / Bunbo
+                X3 = Grid * T1 * Bunshi / Bunbo
                 ErrorProvider1.SetError(Label9, Nothing)
             ElseIf Begin = 2 Then
                 ' This is the average per measure over the two-beat cycle. For example, 16 × (2+1)
                 ' × 4 ÷ 4 ÷ 2 = 24.
-                X3 = Kamen * (T1 + T2) * Bunshi / Bunbo / 2
+                X3 = Grid * (T1 + T2) * Bunshi / Bunbo / 2
 
                 ' The check is whether slots per measure × measure count (Max, as the generators
                 ' read it) fill whole 2-beat cycles. For example, 8×1×3 = 24 and 24 mod (2×4) =
                 ' 0, but 4×1×3 = 12 and 12 mod 8 = 4.
-                Dim a As Decimal = New [Decimal](Kamen * Bunshi)
+                Dim a As Decimal = New [Decimal](Grid * Bunshi)
                 Dim b As Decimal = New [Decimal](2 * Bunbo)
                 Dim d As Decimal = New [Decimal](Max)
 
@@ -175,16 +175,16 @@ Partial Public Class Form1
                     ErrorProvider1.SetError(Label9, "2ビート指定のときは、(譜面の間隔)×(拍子の分子)÷(拍子の分母)、小節数 のいずれかを2の倍数にしてください！！")
                 End If
             ElseIf Begin = 3 Then  '3だったら
-                Dim a As Decimal = New [Decimal](Kamen * Bunshi)
+                Dim a As Decimal = New [Decimal](Grid * Bunshi)
                 Dim b As Decimal = New [Decimal](3 * Bunbo)
 
                 ' If slots per measure divide by 3, every measure starts the pattern at T1 and
                 ' holds the same count.
                 If Decimal.Remainder(a, b) = 0 Then
-                    X3 = Kamen * (T1 + T2 + T3) * Bunshi / Bunbo / 3
+                    X3 = Grid * (T1 + T2 + T3) * Bunshi / Bunbo / 3
                     ErrorProvider1.SetError(Label9, Nothing)
                 Else
-                    X3 = Math.Round(Kamen * Bunshi * (T1 + T2 + T3) / Bunbo / 3, 3)  '3ビート指定でベースノーツ数割り切れない
+                    X3 = Math.Round(Grid * Bunshi * (T1 + T2 + T3) / Bunbo / 3, 3)  '3ビート指定でベースノーツ数割り切れない
                     If Max Mod 3 = 0 Then
                         ErrorProvider1.SetError(Label9, Nothing)
                     Else
@@ -193,7 +193,7 @@ Partial Public Class Form1
 
                     ' Int drops a fractional slot count, so only whole slots per measure are
                     ' walked.
-                    TLN4 = Int(Kamen * Bunshi / Bunbo)
+                    TLN4 = Int(Grid * Bunshi / Bunbo)
 
                     A4 = 0
                     X3 = 0  '小節を0スタートにする
@@ -259,9 +259,9 @@ Partial Public Class Form1
             ElseIf Begin = 4 Then  '4だったら
                 ' This is the average per measure over the four-beat cycle. The check below
                 ' mirrors the 2-beat one, with 4 × denominator as the divisor.
-                X3 = Kamen * (T1 + T2 + T3 + T4) * Bunshi / Bunbo / 4
+                X3 = Grid * (T1 + T2 + T3 + T4) * Bunshi / Bunbo / 4
 
-                Dim a As Decimal = New [Decimal](Kamen * Bunshi)
+                Dim a As Decimal = New [Decimal](Grid * Bunshi)
                 Dim b As Decimal = New [Decimal](4 * Bunbo)
 
                 Dim d As Decimal = New [Decimal](Max)
@@ -280,17 +280,17 @@ Partial Public Class Form1
             ElseIf Begin = 2 Then  '端数の場合つらい
                 TotalN = Decimal.Multiply(X3, New Decimal(Max))
             ElseIf Begin = 3 Then
-                ' Mod binds looser than *, so this reads (Kamen×Bunshi) Mod (3×Bunbo). Either
+                ' Mod binds looser than *, so this reads (Grid×Bunshi) Mod (3×Bunbo). Either
                 ' whole 3-measure cycles or uniform measures allow the plain product.
-                If Max Mod 3 = 0 Or Kamen * Bunshi Mod (3 * Bunbo) = 0 Then  '2拍3拍は全体を3で割ったときの余り=1,2 0,1 極端なだけ
-                    TotalN = Kamen * Bunshi * (T1 + T2 + T3) / Bunbo * Max / 3
+                If Max Mod 3 = 0 Or Grid * Bunshi Mod (3 * Bunbo) = 0 Then  '2拍3拍は全体を3で割ったときの余り=1,2 0,1 極端なだけ
+                    TotalN = Grid * Bunshi * (T1 + T2 + T3) / Bunbo * Max / 3
                 Else
-                    TotalN = Math.Round(Kamen * Bunshi * (T1 + T2 + T3) / Bunbo / 3 * Max, 3)
+                    TotalN = Math.Round(Grid * Bunshi * (T1 + T2 + T3) / Bunbo / 3 * Max, 3)
                     TotalN = 0
 
                     Dim TotalTLN4 As Integer '飛ばし拍子が使えればしたい
 
-                    TotalTLN4 = Int(Kamen * Bunshi / Bunbo)
+                    TotalTLN4 = Int(Grid * Bunshi / Bunbo)
                     ' The running total is X3, plus saraNotes from 2 measures, plus amariN4 from 3
                     ' measures. So Max of 1 to 3 is already exact here.
                     TotalN = X3
@@ -560,7 +560,7 @@ Partial Public Class Form1
             ' kept. The pattern, Begin and the divisibility checks do not apply, so a warning left
             ' from normal mode is cleared.
             ErrorProvider1.SetError(Label9, Nothing)
-            X3 = Decimal.Divide(Decimal.Multiply(Decimal.Multiply(New Decimal(Kamen), NumericUpDown4.Value), New Decimal(Bunshi)), New Decimal(Bunbo))
+            X3 = Decimal.Divide(Decimal.Multiply(Decimal.Multiply(New Decimal(Grid), NumericUpDown4.Value), New Decimal(Bunshi)), New Decimal(Bunbo))
             TotalN = Decimal.Multiply(X3, New Decimal(Max))
 
             Label9.Text = TotalN & " ノーツ　　(" & X3 & " ノーツ/小節)　"
