@@ -48,7 +48,7 @@ Partial Public Class Form1
         ' gives "005".
         Dim Measure_Text = String.Format("{0:000}", Start_Measure)
         Dim B1 As Integer
-        Dim [Set](7) As String, Cons As String
+        Dim [Set](7) As String
         Dim X0 As String
         Dim Fg1 As Integer, Fg2 As Integer
         For Fg1 = 1 To 7
@@ -97,7 +97,7 @@ Partial Public Class Form1
         End Select
         ' Scratch_Phase is declared outside both loops, so the uneven scratch spacing carries across
         ' measures.
-        Dim Scratch_Phase As Integer = 1, Ptn As Integer
+        Dim Scratch_Phase As Integer = 1
         Dim Scratch_Note As String = TextBox3.Text
         Scratch_Note = Scratch_Note.PadLeft(2, "0"c)
         ' Seeds from the timer, so each run gives a different chart.

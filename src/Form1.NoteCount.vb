@@ -63,19 +63,13 @@ Partial Public Class Form1
     Sub CheckBox2_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox2.CheckedChanged
         Dim Kensuuex, dokiex As Integer
         Dim NUexall As Decimal
-        Dim RealTN As Decimal
         Dim TotalN As Decimal
         Dim Begin, Max, Bunshi, Bunbo, Grid, S4, T1, T2, T3, T4, saraNotes As Integer
-        Dim TLN4, hosei, Mod3 As Integer
-        Dim SaraBoo As Boolean
-        Dim A1, A2, A3, X3 As Decimal
+        Dim TLN4, hosei As Integer
+        Dim X3 As Decimal
         Dim A4 As Integer
-        Dim aNotes, bpm As Decimal
-        Dim BPMBoo As Boolean
         Dim amariN4 As Integer 'gosuuzure
         Dim BaseN As Decimal
-        Dim SaraN As String()
-        Dim rPoint As System.Drawing.Point
 
         Bunshi = Convert.ToInt32(NumericUpDown1.Value)
         ' Bunbo is converted implicitly from the combo text. The text must be a whole number or
